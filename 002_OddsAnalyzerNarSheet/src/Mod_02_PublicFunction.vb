@@ -148,4 +148,22 @@ Module Mod_02_PublicFunction
         Return run
     End Function
 
+    ''' <summary>
+    ''' Downloads the page as UTF-8 text into strHtml. Returns False when the download fails. The
+    ''' environment variable KEIBA_WEB_BASE, when set, replaces the site's base address.
+    ''' </summary>
+    Public Function GetHttpSSL(strURL As String) As Boolean
+        Dim strBase As String = Environment.GetEnvironmentVariable("KEIBA_WEB_BASE")
+        If strBase <> "" Then strURL = Replace(strURL, "https://www2.keiba.go.jp", strBase)
+        Try
+            Using client As New System.Net.WebClient()
+                client.Encoding = System.Text.Encoding.UTF8
+                strHtml = client.DownloadString(strURL)
+            End Using
+            Return True
+        Catch ex As Exception
+            Return False
+        End Try
+    End Function
+
 End Module

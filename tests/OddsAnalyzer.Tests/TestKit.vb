@@ -1,0 +1,188 @@
+Imports System.Diagnostics
+Imports System.Net.Sockets
+Imports System.Reflection
+Imports System.Threading
+Imports Mono.Data.Sqlite
+
+''' <summary>
+''' What the tests share: app folders and day files made from the shipped SQL, the website
+''' stand-in, a UI thread for the programs' forms, user choices, and the message boxes shown.
+''' </summary>
+Module TestKit
+
+    Public ReadOnly RepoRoot As String = FindRoot()
+
+    Private Function FindRoot() As String
+        Dim dir As String = AppDomain.CurrentDomain.BaseDirectory
+        Do Until Directory.Exists(Path.Combine(dir, "stubs"))
+            dir = Path.GetDirectoryName(dir.TrimEnd("/"c))
+        Loop
+        Return dir
+    End Function
+
+    ''' <summary>
+    ''' A new app folder, &lt;XDG_CONFIG_HOME&gt;/oddsAnalNar, with an empty OddsAnaIni.mdb and a DB
+    ''' folder, as the README's steps make it.
+    ''' </summary>
+    Function NewAppFolder() As String
+        Dim home As String = Path.Combine(Path.GetTempPath(), "oddsTest" & Guid.NewGuid().ToString("N"))
+        Dim app As String = Path.Combine(home, "oddsAnalNar")
+        Directory.CreateDirectory(Path.Combine(app, "DB"))
+        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", home)
+        RunSql(Path.Combine(app, "OddsAnaIni.mdb"), "002_OddsAnalyzerNarSheet/src/Data/OddsAnaIni.sql")
+        Return app
+    End Function
+
+    ''' <summary>
+    ''' Puts the sample day (2020/12/25, 金沢, races 1 and 2) in the app folder.
+    ''' </summary>
+    Function AddSampleDay(ByVal app As String) As String
+        Dim file As String = Path.Combine(app, "DB", "201225OddsFile.nar")
+        RunSql(file, "002_OddsAnalyzerNarSheet/src/Data/OddsFile.sql", "stubs/SampleDay/201225OddsFile.sql")
+        Return file
+    End Function
+
+    Sub RunSql(ByVal dbFile As String, ByVal ParamArray sqlFiles() As String)
+        Using con As New SqliteConnection("Data Source=" & dbFile)
+            con.Open()
+            For Each f As String In sqlFiles
+                Execute(con, File.ReadAllText(Path.Combine(RepoRoot, f)))
+            Next
+        End Using
+    End Sub
+
+    Sub Execute(ByVal dbFile As String, ByVal sql As String)
+        Using con As New SqliteConnection("Data Source=" & dbFile)
+            con.Open()
+            Execute(con, sql)
+        End Using
+    End Sub
+
+    Private Sub Execute(ByVal con As SqliteConnection, ByVal sql As String)
+        Using cmd As New SqliteCommand(sql, con)
+            cmd.ExecuteNonQuery()
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' The rows of a query, each as an array of its values.
+    ''' </summary>
+    Function Rows(ByVal dbFile As String, ByVal sql As String) As List(Of Object())
+        Dim result As New List(Of Object())
+        Using con As New SqliteConnection("Data Source=" & dbFile & ";FailIfMissing=True")
+            con.Open()
+            Using cmd As New SqliteCommand(sql, con)
+                Using r As SqliteDataReader = cmd.ExecuteReader()
+                    While r.Read()
+                        Dim row(r.FieldCount - 1) As Object
+                        r.GetValues(row)
+                        result.Add(row)
+                    End While
+                End Using
+            End Using
+        End Using
+        Return result
+    End Function
+
+    ''' <summary>
+    ''' The website stand-in, started as the README starts it, on a free port and serving a copy
+    ''' of the saved pages that a test may change; KEIBA_WEB_BASE points the programs at it.
+    ''' </summary>
+    Class Site
+        Implements IDisposable
+        Public ReadOnly Pages As String = Path.Combine(Path.GetTempPath(), "pages" & Guid.NewGuid().ToString("N"))
+        Private ReadOnly server As Process
+
+        Sub New()
+            CopyFolder(Path.Combine(RepoRoot, "stubs", "KeibaWeb", "pages"), Pages)
+            Dim probe As New TcpListener(Net.IPAddress.Loopback, 0)
+            probe.Start()
+            Dim port As Integer = DirectCast(probe.LocalEndpoint, Net.IPEndPoint).Port
+            probe.Stop()
+            Dim exe As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "KeibaWeb.exe")
+            server = Process.Start(New ProcessStartInfo("mono", """" & exe & """ """ & Pages & """ " & port) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+            server.StandardOutput.ReadLine()
+            Environment.SetEnvironmentVariable("KEIBA_WEB_BASE", "http://127.0.0.1:" & port)
+        End Sub
+
+        ''' <summary>
+        ''' Saves a page for another day under that day's name.
+        ''' </summary>
+        Sub CopyPage(ByVal page As String, ByVal fromName As String, ByVal toName As String)
+            File.Copy(Path.Combine(Pages, page, fromName & ".html"), Path.Combine(Pages, page, toName & ".html"), True)
+        End Sub
+
+        Sub Dispose() Implements IDisposable.Dispose
+            server.Kill()
+            server.WaitForExit()
+        End Sub
+    End Class
+
+    Private Sub CopyFolder(ByVal source As String, ByVal target As String)
+        Directory.CreateDirectory(target)
+        For Each f As String In Directory.GetFiles(source)
+            File.Copy(f, Path.Combine(target, Path.GetFileName(f)))
+        Next
+        For Each d As String In Directory.GetDirectories(source)
+            CopyFolder(d, Path.Combine(target, Path.GetFileName(d)))
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Runs a test on a thread of its own, as a program's UI thread: the forms' default instances
+    ''' are new for each test. The forms it opened are closed at its end.
+    ''' </summary>
+    Sub OnUi(ByVal body As Action)
+        Dim failure As Exception = Nothing
+        Dim ui As New Thread(Sub()
+                                 Try
+                                     body()
+                                 Catch ex As Exception
+                                     failure = ex
+                                 Finally
+                                     For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                                         f.Dispose()
+                                     Next
+                                 End Try
+                             End Sub)
+        ui.SetApartmentState(ApartmentState.STA)
+        ui.Start()
+        ui.Join()
+        If failure IsNot Nothing Then Throw New Exception(failure.ToString(), failure)
+    End Sub
+
+    ''' <summary>
+    ''' Answers each message box shown while body runs, as a user clicking OK, and returns their
+    ''' texts.
+    ''' </summary>
+    Function Messages(ByVal body As Action) As List(Of String)
+        Dim texts As New List(Of String)
+        Dim answer As New System.Windows.Forms.Timer With {.Interval = 50}
+        AddHandler answer.Tick, Sub()
+                                    For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                                        Dim text As FieldInfo = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+                                        If text IsNot Nothing AndAlso f.Visible Then
+                                            texts.Add(CStr(text.GetValue(f)))
+                                            f.Close()
+                                        End If
+                                    Next
+                                End Sub
+        answer.Start()
+        Try
+            body()
+        Finally
+            answer.Dispose()
+        End Try
+        Return texts
+    End Function
+
+    ''' <summary>
+    ''' Chooses an item of a combo box as a user does, which raises SelectionChangeCommitted.
+    ''' </summary>
+    Sub Choose(ByVal box As ComboBox, ByVal item As String)
+        box.SelectedIndex = box.Items.IndexOf(item)
+        Assert.NotEqual(-1, box.SelectedIndex)
+        GetType(ComboBox).GetMethod("OnSelectionChangeCommitted", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(box, {EventArgs.Empty})
+    End Sub
+
+End Module
