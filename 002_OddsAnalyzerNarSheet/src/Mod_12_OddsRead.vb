@@ -186,7 +186,7 @@ Err_Sub:
             strSQL = strSQL & " WHERE  R_code = ?"
             strSQL = strSQL & " AND  tarNo = ?"
             strSQL = strSQL & " AND  timeNo = ?"
-            pOpenRs01(R_code(tarZyoNo, tarRno), CStr(i), timeNo)
+            pOpenRs01(R_code(tarZyoNo, tarRno), CStr(i), tarTimeNo)
 
             ' This works as an upsert keyed on race code, horse and time slot. Reading the same
             ' slot again overwrites the earlier row instead of adding a second one.
@@ -259,7 +259,6 @@ Err_Sub:
             Next j
         Next i
 
-        dbRs02.Close()
         '---------------------
         '---------------------
         For i = 1 To R_tousuu(tarZyoNo, tarRno)
@@ -357,7 +356,7 @@ Err_Sub:
             strSQL = strSQL & " WHERE  R_code = ?"
             strSQL = strSQL & " AND  tarNo = ?"
             strSQL = strSQL & " AND  timeNo = ?"
-            pOpenRs01(R_code(tarZyoNo, tarRno), i, timeNo)
+            pOpenRs01(R_code(tarZyoNo, tarRno), i, tarTimeNo)
 
             If dbRs01.RecordCount = 0 Then dbRs01.AddNew()
 

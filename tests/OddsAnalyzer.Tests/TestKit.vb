@@ -185,4 +185,21 @@ Module TestKit
         GetType(ComboBox).GetMethod("OnSelectionChangeCommitted", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(box, {EventArgs.Empty})
     End Sub
 
+    ''' <summary>
+    ''' Clicks a cell of a grid as a user does, which raises CellClick.
+    ''' </summary>
+    Sub ClickCell(ByVal grid As DataGridView, ByVal column As Integer, ByVal row As Integer)
+        GetType(DataGridView).GetMethod("OnCellClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(grid, {New DataGridViewCellEventArgs(column, row)})
+    End Sub
+
+    ''' <summary>
+    ''' A new working folder for a program run, made the current folder.
+    ''' </summary>
+    Function NewWorkFolder() As String
+        Dim work As String = Path.Combine(Path.GetTempPath(), "work" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(work)
+        Environment.CurrentDirectory = work
+        Return work
+    End Function
+
 End Module
