@@ -202,4 +202,19 @@ Module TestKit
         Return work
     End Function
 
+    ''' <summary>
+    ''' Takes the JPEG the programs write as C:\VB\Shop\TwitterZenba\oddsFrm01Main: libgdiplus
+    ''' saves it under that name in the working folder, which MONO_IOMAP would map away, so a
+    ''' plain mv moves it aside first. Returns the picture's size.
+    ''' </summary>
+    Function TakeJpeg(ByVal work As String) As Drawing.Size
+        Dim saved As String = Directory.GetFiles(work).Single(Function(n) n.EndsWith("\oddsFrm01Main.jpg"))
+        Dim taken As String = Path.Combine(work, "taken.jpg")
+        Process.Start("mv", """" & saved & """ """ & taken & """").WaitForExit()
+        Using picture As Drawing.Image = Drawing.Image.FromFile(taken)
+            TakeJpeg = picture.Size
+        End Using
+        File.Delete(taken)
+    End Function
+
 End Module

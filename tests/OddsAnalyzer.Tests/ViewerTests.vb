@@ -180,4 +180,198 @@ Public Class ViewerTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub ReadingNewOddsStoresSharesScoresAndRanksAndAddsTheTime()
+        Dim day As String = AddSampleDay(NewAppFolder())
+        Using New Site()
+            OnUi(Sub()
+                     Dim f As frm01Main = Viewer()
+                     OpenRace(f, 2)
+                     ' A read after the start is stored at the start's slot, 16:05 (425).
+                     Assert.Equal({"競走成績を読み込めません"}, Messages(Sub() f.Button7.PerformClick()))
+                     Assert.Equal({"16:05", "16:00", "15:35"}, Items(f.ComboBox3))
+                     Assert.Equal("16:05", f.ComboBox11.Text)
+                     Assert.Equal("16:05のオッズ情報を追加", f.ToolStripStatusLabel1.Text)
+                 End Sub)
+        End Using
+        Dim slot As String = " FROM {0} WHERE R_code = '" & Race2 & "' AND timeNo = 425"
+        Assert.Single(Rows(day, String.Format("SELECT *" & slot, "T_ReadOdds")))
+        Dim odds As List(Of Object()) = Rows(day, String.Format("SELECT tarNo, oddsTansyo" & slot & " ORDER BY tarNo", "T_OddsTansyo"))
+        Assert.Equal(8, odds.Count)
+        Assert.Equal(2.4, CDbl(odds(1)(1)), 3)
+        Assert.Equal(28, Rows(day, String.Format("SELECT *" & slot, "T_OddsUmaHuku")).Count)
+        Assert.Equal(56, Rows(day, String.Format("SELECT *" & slot, "T_OddsUmaTan")).Count)
+        Assert.Equal(28, Rows(day, String.Format("SELECT *" & slot, "T_OddsWide")).Count)
+        Assert.Equal(56, Rows(day, String.Format("SELECT *" & slot, "T_OddsSanrenHuku")).Count)
+        Assert.Equal(336, Rows(day, String.Format("SELECT *" & slot, "T_OddsSanrenTan")).Count)
+
+        ' Win share is (1 / odds) over the sum of (1 / odds); deviation scores average 50; the
+        ' shortest odds rank first.
+        Dim shares As List(Of Object()) = Rows(day, String.Format("SELECT tarNo, rituTansyo, hensaTansyo, zyuniTansyo, rituUmaHuku, rituSanrenTan" & slot & " ORDER BY tarNo", "T_TokuhyoRitu"))
+        Assert.Equal(8, shares.Count)
+        Dim total As Double = odds.Sum(Function(r) 1 / CDbl(r(1)))
+        For i As Integer = 0 To 7
+            Assert.Equal(1 / CDbl(odds(i)(1)) / total, CDbl(shares(i)(1)), 4)
+        Next
+        Assert.Equal(50, shares.Average(Function(r) CDbl(r(2))), 3)
+        Assert.Equal(1, CDbl(shares(1)(3)))
+        Assert.Equal(1, shares.Sum(Function(r) CDbl(r(4))), 3)
+        Assert.Equal(1, shares.Sum(Function(r) CDbl(r(5))), 3)
+    End Sub
+
+    <Fact>
+    Public Sub ReadingTheSameSlotAgainOverwritesItsRows()
+        Dim day As String = AddSampleDay(NewAppFolder())
+        Using site As New Site()
+            OnUi(Sub()
+                     Dim f As frm01Main = Viewer()
+                     OpenRace(f, 2)
+                     Messages(Sub() f.Button7.PerformClick())
+                     ' Runner 1's win odds change from 8.9 to 20.0 before the second read.
+                     Dim page As String = Path.Combine(site.Pages, "OddsTanFuku", "20201225_22_2.html")
+                     File.WriteAllText(page, Regex.Replace(File.ReadAllText(page), "(<td>サンタクロス</td><td>)[0-9.]+", "${1}20.0"))
+                     Messages(Sub() f.Button7.PerformClick())
+                 End Sub)
+        End Using
+        Dim slot As String = " FROM {0} WHERE R_code = '" & Race2 & "' AND timeNo = 425 ORDER BY tarNo"
+        Dim odds As List(Of Object()) = Rows(day, String.Format("SELECT tarNo, oddsTansyo" & slot, "T_OddsTansyo"))
+        Assert.Equal(Enumerable.Range(1, 8), odds.Select(Function(r) CInt(r(0))))
+        Assert.Equal(20.0, CDbl(odds(0)(1)), 3)
+        Dim shares As List(Of Object()) = Rows(day, String.Format("SELECT tarNo, rituTansyo" & slot, "T_TokuhyoRitu"))
+        Assert.Equal(Enumerable.Range(1, 8), shares.Select(Function(r) CInt(r(0))))
+        Assert.Equal(1 / 20.0 / odds.Sum(Function(r) 1 / CDbl(r(1))), CDbl(shares(0)(1)), 4)
+        Assert.Single(Rows(day, String.Format("SELECT *" & slot.Replace(" ORDER BY tarNo", ""), "T_ReadOdds")))
+        Assert.Equal(28, Rows(day, String.Format("SELECT *" & slot.Replace(" ORDER BY tarNo", ""), "T_OddsUmaHuku")).Count)
+    End Sub
+
+    <Fact>
+    Public Sub ANoOddsNoticeLeavesTheListsButStoresWhatWasRead()
+        Dim day As String = AddSampleDay(NewAppFolder())
+        Using site As New Site()
+            ' Race 1 without its result page keeps the odds button; its trifecta page has the notice.
+            File.Delete(Path.Combine(site.Pages, "RaceMarkTable", "20201225_22_1.html"))
+            OnUi(Sub()
+                     Dim f As frm01Main = Viewer()
+                     Assert.Equal({"競走成績を読み込めません"}, OpenRace(f, 1))
+                     Messages(Sub() f.Button7.PerformClick())
+                     Assert.Equal({"15:25", "15:00"}, Items(f.ComboBox3))
+                     Assert.NotEqual("15:30のオッズ情報を追加", f.ToolStripStatusLabel1.Text)
+                 End Sub)
+        End Using
+        Dim slot As String = " FROM {0} WHERE R_code = '" & Race1 & "' AND timeNo = 390"
+        Assert.Single(Rows(day, String.Format("SELECT *" & slot, "T_ReadOdds")))
+        Assert.Equal(8, Rows(day, String.Format("SELECT *" & slot, "T_OddsTansyo")).Count)
+        Assert.Empty(Rows(day, String.Format("SELECT *" & slot, "T_OddsSanrenTan")))
+    End Sub
+
+    <Fact>
+    Public Sub GetHttpSSLReadsAHeldPageAndFailsOnOneNotHeld()
+        Using New Site()
+            Assert.True(Mod_02_PublicFunction.GetHttpSSL("https://www2.keiba.go.jp/KeibaWeb/TodayRaceInfo/RaceList?k_raceDate=2020%2f12%2f25&k_babaCode=22"))
+            Assert.Contains("ジングルベル賞", Mod_01_PublicDim.strHtml)
+            Assert.False(Mod_02_PublicFunction.GetHttpSSL("https://www2.keiba.go.jp/KeibaWeb/TodayRaceInfo/RaceList?k_raceDate=2020%2f12%2f26&k_babaCode=22"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ClickingARunnersCellShowsItsDetailOddsButNotForTrios()
+        Dim day As String = AddSampleDay(NewAppFolder())
+        Using New Site()
+            OnUi(Sub()
+                     Dim f As frm01Main = Viewer()
+                     OpenRace(f, 1)
+                     Dim detail As DataGridView = OddsAnalyzerNarSheet.My.MyProject.Forms.frm04DetailOdds.DataGridView1
+                     ' Runner 3's quinella column: its pairs with the odds of the latest reading.
+                     ClickCell(f.DataGridView1, 8, 2)
+                     Assert.True(detail.Visible)
+                     Dim odds As Object = Rows(day, "SELECT oddsUmaHuku FROM T_OddsUmaHuku WHERE R_code = '" & Race1 & "' AND tarNo01 = 1 AND tarNo02 = 3 AND timeNo = 385")(0)(0)
+                     Assert.Equal("1-3", detail.Item(0, 0).Value)
+                     Assert.Equal(Format(CDbl(odds), "#0.0"), detail.Item(1, 0).Value)
+                     Assert.Equal("3-8", detail.Item(0, 6).Value)
+
+                     ClickCell(f.DataGridView1, 3, 2)
+                     Assert.Equal("単", detail.Columns(1).HeaderText)
+                     Assert.Equal(f.DataGridView1.Item(3, 2).Value, detail.Item(1, 2).Value)
+
+                     Assert.Equal({"詳細オッズ表示は現在の所、三連系には対応していません"}, Messages(Sub() ClickCell(f.DataGridView1, 14, 2)))
+                 End Sub)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SettingsAreSavedToTheIniFileAndComeBackAtTheNextStart()
+        Dim app As String = NewAppFolder()
+        AddSampleDay(app)
+        OnUi(Sub()
+                 Dim f As frm01Main = Viewer()
+                 Messages(Sub() f.Show())
+                 f.ToolStripButton1.PerformClick()
+                 Dim ini As frm02Ini = OddsAnalyzerNarSheet.My.MyProject.Forms.frm02Ini
+                 Assert.True(ini.Visible)
+                 Assert.Equal({"10", "5", "3", "1"}, {ini.TextBox1.Text, ini.TextBox2.Text, ini.TextBox4.Text, ini.TextBox3.Text})
+                 ini.ComboBox4.Text = "順位"
+                 ini.ComboBox7.Text = "全馬一覧"
+                 ini.TextBox1.Text = "12"
+                 ini.TextBox2.Text = "6"
+                 Assert.Empty(Messages(Sub() ini.Button1.PerformClick()))
+             End Sub)
+        Dim saved As List(Of Object()) = Rows(Path.Combine(app, "OddsAnaIni.mdb"), "SELECT iniGridKoumoku, iniGraphMode, sikiiTokuhyou1, sikiiTokuhyou2, sikiiZyuni1 FROM T_ini")
+        Assert.Single(saved)
+        Assert.Equal({"順位", "全馬一覧", 12.0F, 6.0F, 3.0F}, saved(0))
+        OnUi(Sub()
+                 Dim f As frm01Main = Viewer()
+                 Messages(Sub() f.Show())
+                 Assert.Equal("順位", f.ComboBox4.Text)
+                 Assert.Equal("全馬一覧", f.ComboBox7.Text)
+                 Assert.Equal(-12, Mod_01_PublicDim.sikiiTokuhyou(1))
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub SettingsWithASmallerFirstThresholdOrNoNumberAreRefused()
+        Dim app As String = NewAppFolder()
+        AddSampleDay(app)
+        OnUi(Sub()
+                 Dim f As frm01Main = Viewer()
+                 Messages(Sub() f.Show())
+                 f.ToolStripButton1.PerformClick()
+                 Dim ini As frm02Ini = OddsAnalyzerNarSheet.My.MyProject.Forms.frm02Ini
+                 ini.TextBox6.Text = "2"
+                 Assert.Equal({"白抜きを大きな値にしてください"}, Messages(Sub() ini.Button1.PerformClick()))
+                 ini.TextBox6.Text = "8"
+                 ini.TextBox7.Text = "x"
+                 Assert.Equal({"整数を入力してください"}, Messages(Sub() ini.Button1.PerformClick()))
+             End Sub)
+        Assert.Empty(Rows(Path.Combine(app, "OddsAnaIni.mdb"), "SELECT * FROM T_ini"))
+    End Sub
+
+    <Fact>
+    Public Sub AdminModeWritesTheWindowAsJpegAndPutsThePostTextOnTheClipboard()
+        Dim app As String = NewAppFolder()
+        AddSampleDay(app)
+        File.WriteAllText(Path.Combine(app, "00kanri.id"), "")
+        Dim work As String = NewWorkFolder()
+        Directory.CreateDirectory(Path.Combine(work, "C:", "VB", "Shop", "motoTxt", "Odds"))
+        File.Copy(Path.Combine(RepoRoot, "002_OddsAnalyzerNarSheet", "src", "Data", "Twitter時系列グラフ.txt"), Path.Combine(work, "C:", "VB", "Shop", "motoTxt", "Odds", "Twitter時系列グラフ.txt"))
+        Using New Site()
+            OnUi(Sub()
+                     Dim f As frm01Main = Viewer()
+                     OpenRace(f, 1)
+                     Assert.True(f.ToolStripButton3.Visible)
+                     f.ToolStripButton3.PerformClick()
+                     Dim kanri As frm03Kanri = OddsAnalyzerNarSheet.My.MyProject.Forms.frm03Kanri
+                     Assert.Equal(New Point(0, 720), kanri.Location)
+                     Assert.Equal("1番", kanri.ComboBox1.Text)
+
+                     kanri.Button1.PerformClick()
+                     Assert.Equal(f.Size, TakeJpeg(work))
+
+                     ' Runner 1, first in win share at its last reading, finished second.
+                     kanri.Button2.PerformClick()
+                     Assert.Equal(f.Size, TakeJpeg(work))
+                     Assert.Equal("12/25(金) 金沢競馬 1R" & vbCrLf & "1番(単勝1人気)の得票率の推移" & vbCrLf & "結果は2着でした" & vbCrLf & "#地方競馬 #オッズ", Clipboard.GetText())
+                 End Sub)
+        End Using
+    End Sub
+
 End Class

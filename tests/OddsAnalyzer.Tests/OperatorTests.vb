@@ -1,0 +1,58 @@
+Imports OddsAnalyzerNarMain
+
+''' <summary>
+''' The operator's tool, 001_OddsAnalyzerNarMain, on today's day file.
+''' </summary>
+Public Class OperatorTests
+
+    Private Shared Function Main() As frm01Main
+        Return OddsAnalyzerNarMain.My.MyProject.Forms.frm01Main
+    End Function
+
+    ''' <summary>
+    ''' Today's day file with race 1 at 金沢 starting at 15:00; returns its file.
+    ''' </summary>
+    Private Shared Function AddToday(ByVal app As String) As String
+        Dim day As String = Path.Combine(app, "DB", Format(Now, "yyMMdd") & "OddsFile.nar")
+        RunSql(day, "002_OddsAnalyzerNarSheet/src/Data/OddsFile.sql")
+        Execute(day, "INSERT INTO T_RaceTime VALUES ('金沢" & Format(Now, "yyMMdd") & "01', '" & Format(Now, "yyyy-MM-dd") & " 00:00:00', '15:00', 8, 0, 1400, 'ジングルベル賞')")
+        Return day
+    End Function
+
+    <Fact>
+    Public Sub RefreshingStartTimesUpdatesAndAddsTheRaceListTimes()
+        Dim day As String = AddToday(NewAppFolder())
+        Using site As New Site()
+            site.CopyPage("RaceList", "20201225_22", Format(Now, "yyyyMMdd") & "_22")
+            OnUi(Sub()
+                     Dim f As frm01Main = Main()
+                     f.Show()
+                     Assert.Equal("金沢", Mod_01_PublicDim.TrackCodes(1))
+                     f.ToolStripButton1.PerformClick()
+                     Assert.Equal("読込完了！", f.ToolStripStatusLabel1.Text)
+                 End Sub)
+        End Using
+        ' Race 1's time is updated; race 2, whose time sits inside a tag on the page, is added.
+        Dim times As List(Of Object()) = Rows(day, "SELECT R_code, R_stime FROM T_RaceTime ORDER BY R_code")
+        Dim today As String = Format(Now, "yyMMdd")
+        Assert.Equal({"金沢" & today & "01", "15:30"}, times(0))
+        Assert.Equal({"金沢" & today & "02", "16:05"}, times(1))
+        Assert.Equal(2, times.Count)
+    End Sub
+
+    <Fact>
+    Public Sub AdminButtonOpensTheFormThatWritesTheWindowAsJpeg()
+        AddToday(NewAppFolder())
+        Dim work As String = NewWorkFolder()
+        OnUi(Sub()
+                 Dim f As frm01Main = Main()
+                 f.Show()
+                 f.ToolStripButton2.PerformClick()
+                 Dim kanri As Frm02Kanri = OddsAnalyzerNarMain.My.MyProject.Forms.Frm02Kanri
+                 Assert.True(kanri.Visible)
+                 kanri.Button1.PerformClick()
+                 Assert.Equal(f.Size, TakeJpeg(work))
+             End Sub)
+    End Sub
+
+End Class
