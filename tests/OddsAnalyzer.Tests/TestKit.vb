@@ -12,6 +12,12 @@ Module TestKit
 
     Public ReadOnly RepoRoot As String = FindRoot()
 
+    ''' <summary>
+    ''' Opens the X display before any test sets an environment variable: Mono's first
+    ''' XOpenDisplay, done later on a UI thread, now and then found no display.
+    ''' </summary>
+    Private ReadOnly Screen As Drawing.Rectangle = Windows.Forms.Screen.PrimaryScreen.Bounds
+
     Private Function FindRoot() As String
         Dim dir As String = AppDomain.CurrentDomain.BaseDirectory
         Do Until Directory.Exists(Path.Combine(dir, "stubs"))

@@ -24,6 +24,15 @@ Public Class ViewerTests
         Return Messages(Sub() f.buttRace(raceNo - 1).PerformClick())
     End Function
 
+    ''' <summary>
+    ''' Starts the viewer and opens its settings dialog from the toolbar.
+    ''' </summary>
+    Private Shared Function OpenSettings() As frm02Ini
+        Messages(Sub() Viewer().Show())
+        Viewer().ToolStripButton1.PerformClick()
+        Return OddsAnalyzerNarSheet.My.MyProject.Forms.frm02Ini
+    End Function
+
     Private Shared Function Items(ByVal box As ComboBox) As String()
         Return box.Items.Cast(Of String)().ToArray()
     End Function
@@ -303,10 +312,7 @@ Public Class ViewerTests
         Dim app As String = NewAppFolder()
         AddSampleDay(app)
         OnUi(Sub()
-                 Dim f As frm01Main = Viewer()
-                 Messages(Sub() f.Show())
-                 f.ToolStripButton1.PerformClick()
-                 Dim ini As frm02Ini = OddsAnalyzerNarSheet.My.MyProject.Forms.frm02Ini
+                 Dim ini As frm02Ini = OpenSettings()
                  Assert.True(ini.Visible)
                  Assert.Equal({"10", "5", "3", "1"}, {ini.TextBox1.Text, ini.TextBox2.Text, ini.TextBox4.Text, ini.TextBox3.Text})
                  ini.ComboBox4.Text = "順位"
@@ -332,10 +338,7 @@ Public Class ViewerTests
         Dim app As String = NewAppFolder()
         AddSampleDay(app)
         OnUi(Sub()
-                 Dim f As frm01Main = Viewer()
-                 Messages(Sub() f.Show())
-                 f.ToolStripButton1.PerformClick()
-                 Dim ini As frm02Ini = OddsAnalyzerNarSheet.My.MyProject.Forms.frm02Ini
+                 Dim ini As frm02Ini = OpenSettings()
                  ini.TextBox6.Text = "2"
                  Assert.Equal({"白抜きを大きな値にしてください"}, Messages(Sub() ini.Button1.PerformClick()))
                  ini.TextBox6.Text = "8"
