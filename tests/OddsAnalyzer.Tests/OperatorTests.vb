@@ -38,6 +38,15 @@ Public Class OperatorTests
         Assert.Equal({"金沢" & today & "01", "15:30"}, times(0))
         Assert.Equal({"金沢" & today & "02", "16:05"}, times(1))
         Assert.Equal(2, times.Count)
+
+        ' The viewer lists today's races, the added one among them.
+        OnUi(Sub()
+                 Dim viewer As OddsAnalyzerNarSheet.frm01Main = OddsAnalyzerNarSheet.My.MyProject.Forms.frm01Main
+                 Assert.Empty(Messages(Sub() viewer.Show()))
+                 Assert.Empty(Messages(Sub() Choose(viewer.ComboBox2, "金沢")))
+                 Assert.Equal("レースを選択して下さい。", viewer.ToolStripStatusLabel1.Text)
+                 Assert.Equal("16:05", OddsAnalyzerNarSheet.Mod_01_PublicDim.R_stime(0, 2))
+             End Sub)
     End Sub
 
     <Fact>

@@ -139,6 +139,12 @@ Module TestKit
     ''' are new for each test. The forms it opened are closed at its end.
     ''' </summary>
     Sub OnUi(ByVal body As Action)
+        ' New connection objects, as a new run of a program has, so that one that a failed test left
+        ' open fails no other test.
+        OddsAnalyzerNarSheet.Mod_01_PublicDim.dbCon01 = New ADODB.Connection
+        OddsAnalyzerNarSheet.Mod_01_PublicDim.dbRs01 = New ADODB.Recordset
+        OddsAnalyzerNarMain.Mod_01_PublicDim.DbConnection1 = New ADODB.Connection
+        OddsAnalyzerNarMain.Mod_01_PublicDim.Recordset1 = New ADODB.Recordset
         Dim failure As Exception = Nothing
         Dim ui As New Thread(Sub()
                                  Try

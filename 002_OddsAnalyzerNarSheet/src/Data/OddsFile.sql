@@ -1,6 +1,8 @@
 -- Day file <appPath>/DB/<yyMMdd>OddsFile.nar (a SQLite file for the ADODB stand-in).
 -- R_code is the venue name (2 characters), yyMMdd and the race number (2 digits).
-CREATE TABLE T_RaceTime (R_code TEXT, R_date DATETIME, R_stime TEXT, R_tousuu INTEGER, R_siba INTEGER, R_kyori INTEGER, R_name TEXT);
+-- Number fields default to 0, as Access number fields do: the operator's tool adds races with
+-- only R_code and R_stime.
+CREATE TABLE T_RaceTime (R_code TEXT, R_date DATETIME, R_stime TEXT, R_tousuu INTEGER DEFAULT 0, R_siba INTEGER DEFAULT 0, R_kyori INTEGER DEFAULT 0, R_name TEXT);
 CREATE TABLE T_ReadOdds (R_code TEXT, timeNo INTEGER, R_date DATETIME);
 CREATE TABLE T_Uma (R_code TEXT, U_no INTEGER, U_name TEXT, U_waku INTEGER, anaHensaChi REAL, hensaChiRank TEXT, SirusiNew TEXT);
 CREATE TABLE T_TokuhyoRitu (R_code TEXT, tarNo INTEGER, timeNo INTEGER,
