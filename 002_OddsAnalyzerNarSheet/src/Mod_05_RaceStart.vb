@@ -155,8 +155,7 @@ L2:
             zyuniUmaTan(tarNo, timeNo) = dbRs01.Fields("zyuniUmaTan").Value
             zyuniSanrenHuku(tarNo, timeNo) = dbRs01.Fields("zyuniSanrenHuku").Value
             zyuniSanrenTan(tarNo, timeNo) = dbRs01.Fields("zyuniSanrenTan").Value
-            ' Wide columns are read only when the table has more than 22 fields; otherwise the
-            ' wide arrays keep their earlier values, since pInitial does not clear them.
+            ' Wide columns are read only when the table has more than 22 fields.
             If dbRs01.Fields.Count > 22 Then
                 hensaWide(tarNo, timeNo) = dbRs01.Fields("hensaWide").Value
                 rituWide(tarNo, timeNo) = dbRs01.Fields("rituWide").Value
@@ -244,7 +243,7 @@ L0:
 
     ''' <summary>
     ''' Zeroes the per-race arrays for runner numbers 0 to 18 and timeNo 0 to 1000; every array here
-    ''' must be at least that large. The wide share, deviation and rank arrays are not reset.
+    ''' must be at least that large.
     ''' </summary>
     Private Sub pInitial()
         If Not booKanri Then
@@ -273,6 +272,9 @@ L0:
                 zyuniUmaTan(tarNo, timeNo) = 0
                 zyuniSanrenHuku(tarNo, timeNo) = 0
                 zyuniSanrenTan(tarNo, timeNo) = 0
+                rituWide(tarNo, timeNo) = 0
+                hensaWide(tarNo, timeNo) = 0
+                zyuniWide(tarNo, timeNo) = 0
             Next timeNo
         Next tarNo
         For tarNo = 0 To 18
