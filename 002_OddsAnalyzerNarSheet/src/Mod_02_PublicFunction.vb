@@ -149,7 +149,7 @@ Module Mod_02_PublicFunction
     End Function
 
     ''' <summary>
-    ''' Downloads the page as UTF-8 text into strHtml. Returns False when the download fails. The
+    ''' Downloads the page as UTF-8 text into strHtml. Returns False, with strHtml empty, when the download fails. The
     ''' environment variable KEIBA_WEB_BASE, when set, replaces the site's base address.
     ''' </summary>
     Public Function GetHttpSSL(strURL As String) As Boolean
@@ -162,6 +162,7 @@ Module Mod_02_PublicFunction
             End Using
             Return True
         Catch ex As Exception
+            strHtml = ""
             Return False
         End Try
     End Function
