@@ -60,6 +60,18 @@ Public Class frm01Main
     End Sub
 
     ''' <summary>
+    ''' A click on a legend entry, where subDrawGraph draws it (80 pixels a column, 20 a line),
+    ''' chooses that bet type as 強調式別.
+    ''' </summary>
+    Private Sub PictureBox2_MouseClick(sender As Object, e As MouseEventArgs) Handles PictureBox2.MouseClick
+        Dim entries(,) As String = {{"単勝", "複勝"}, {"馬複", "馬単"}, {"ワイド", ""}, {"三連複", "三連単"}}
+        If R_no = 0 Or e.X < 0 Or e.X >= 320 Or e.Y < 0 Or e.Y >= 40 Then Exit Sub
+        If entries(e.X \ 80, e.Y \ 20) = "" Then Exit Sub
+        ComboBox9.Text = entries(e.X \ 80, e.Y \ 20)
+        pDrawGraph()
+    End Sub
+
+    ''' <summary>
     ''' Draws the graph of the mode in ComboBox7, the way subRaceStart does.
     ''' </summary>
     Private Sub pDrawGraph()
@@ -95,6 +107,30 @@ Public Class frm01Main
 
     Private Sub ToolStripButton3_Click(sender As Object, e As EventArgs) Handles ToolStripButton3.Click
         frm03Kanri.Show()
+    End Sub
+
+    ''' <summary>
+    ''' Replaces Control.DrawToBitmap for F_outForm01MainToJpeg: under Mono it paints only the
+    ''' window itself, at the bitmap's origin, and none of its controls. This paints the window, then
+    ''' each visible control, and the controls inside those, at its place in the window.
+    ''' </summary>
+    Public Shadows Sub DrawToBitmap(bitmap As Bitmap, targetBounds As Rectangle)
+        MyBase.DrawToBitmap(bitmap, targetBounds)
+        Using g As Graphics = Graphics.FromImage(bitmap)
+            pDrawControls(g, Me)
+        End Using
+    End Sub
+
+    Private Sub pDrawControls(g As Graphics, parent As Control)
+        For Each child As Control In parent.Controls
+            If child.Visible And child.Width > 0 And child.Height > 0 Then
+                Using picture As New Bitmap(child.Width, child.Height)
+                    child.DrawToBitmap(picture, New Rectangle(0, 0, child.Width, child.Height))
+                    g.DrawImage(picture, parent.PointToScreen(child.Location) - New Size(Location))
+                End Using
+                pDrawControls(g, child)
+            End If
+        Next
     End Sub
 
 End Class

@@ -28,6 +28,8 @@ Public Class OperatorTests
                      Dim f As frm01Main = Main()
                      f.Show()
                      Assert.Equal("金沢", Mod_01_PublicDim.TrackCodes(1))
+                     ' No 00kanri.id: no admin button.
+                     Assert.False(f.ToolStripButton2.Visible)
                      f.ToolStripButton1.PerformClick()
                      Assert.Equal("読込完了！", f.ToolStripStatusLabel1.Text)
                  End Sub)
@@ -50,8 +52,27 @@ Public Class OperatorTests
     End Sub
 
     <Fact>
-    Public Sub AdminButtonOpensTheFormThatWritesTheWindowAsJpeg()
-        AddToday(NewAppFolder())
+    Public Sub AVenueWhoseRaceListCannotBeReadKeepsItsTimes()
+        Dim day As String = AddToday(NewAppFolder())
+        Dim today As String = Format(Now, "yyMMdd")
+        Execute(day, "INSERT INTO T_RaceTime VALUES ('名古" & today & "01', '" & Format(Now, "yyyy-MM-dd") & " 00:00:00', '12:00', 10, 0, 1400, '名古屋1R')")
+        Using site As New Site()
+            ' 金沢's list is served, 名古屋's is not.
+            site.CopyPage("RaceList", "20201225_22", Format(Now, "yyyyMMdd") & "_22")
+            OnUi(Sub()
+                     Main().Show()
+                     Main().ToolStripButton1.PerformClick()
+                 End Sub)
+        End Using
+        Assert.Equal({"名古" & today & "01", "12:00"}, Rows(day, "SELECT R_code, R_stime FROM T_RaceTime WHERE R_code LIKE '名古%'").Single())
+        Assert.Equal("15:30", Rows(day, "SELECT R_stime FROM T_RaceTime WHERE R_code = '金沢" & today & "01'").Single()(0))
+    End Sub
+
+    <Fact>
+    Public Sub AdminButtonOpensTheFormThatWritesTheWindowAsJpegAndStays()
+        Dim app As String = NewAppFolder()
+        AddToday(app)
+        File.WriteAllText(Path.Combine(app, "00kanri.id"), "")
         Dim work As String = NewWorkFolder()
         OnUi(Sub()
                  Dim f As frm01Main = Main()
@@ -60,7 +81,11 @@ Public Class OperatorTests
                  Dim kanri As Frm02Kanri = OddsAnalyzerNarMain.My.MyProject.Forms.Frm02Kanri
                  Assert.True(kanri.Visible)
                  kanri.Button1.PerformClick()
-                 Assert.Equal(f.Size, TakeJpeg(work))
+                 Dim picture As Drawing.Bitmap = TakeJpeg(work)
+                 Assert.Equal(f.Size, picture.Size)
+                 ' The picture shows the toolbar's 発走時刻更新; 管理 is hidden for the picture only.
+                 Assert.True(ShowsText(picture, f, f.ToolStrip1, f.ToolStripButton1.Bounds))
+                 Assert.True(f.ToolStripButton2.Visible)
              End Sub)
     End Sub
 

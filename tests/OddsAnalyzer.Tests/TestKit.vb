@@ -205,6 +205,13 @@ Module TestKit
     End Sub
 
     ''' <summary>
+    ''' Clicks a control at a point as a user does, which raises MouseClick.
+    ''' </summary>
+    Sub ClickAt(ByVal c As Control, ByVal x As Integer, ByVal y As Integer)
+        GetType(Control).GetMethod("OnMouseClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {New MouseEventArgs(MouseButtons.Left, 1, x, y, 0)})
+    End Sub
+
+    ''' <summary>
     ''' A new working folder for a program run, made the current folder.
     ''' </summary>
     Function NewWorkFolder() As String
@@ -217,16 +224,25 @@ Module TestKit
     ''' <summary>
     ''' Takes the JPEG the programs write as C:\VB\Shop\TwitterZenba\oddsFrm01Main: libgdiplus
     ''' saves it under that name in the working folder, which MONO_IOMAP would map away, so a
-    ''' plain mv moves it aside first. Returns the picture's size.
+    ''' plain mv moves it aside first. Returns the picture.
     ''' </summary>
-    Function TakeJpeg(ByVal work As String) As Drawing.Size
+    Function TakeJpeg(ByVal work As String) As Drawing.Bitmap
         Dim saved As String = Directory.GetFiles(work).Single(Function(n) n.EndsWith("\oddsFrm01Main.jpg"))
         Dim taken As String = Path.Combine(work, "taken.jpg")
         Process.Start("mv", """" & saved & """ """ & taken & """").WaitForExit()
         Using picture As Drawing.Image = Drawing.Image.FromFile(taken)
-            TakeJpeg = picture.Size
+            TakeJpeg = New Drawing.Bitmap(picture)
         End Using
         File.Delete(taken)
+    End Function
+
+    ''' <summary>
+    ''' Whether a window's picture shows dark pixels, such as text, in an area of one of its
+    ''' controls (in that control's coordinates).
+    ''' </summary>
+    Function ShowsText(ByVal picture As Drawing.Bitmap, ByVal window As Form, ByVal c As Control, ByVal area As Drawing.Rectangle) As Boolean
+        Dim corner As Drawing.Point = c.PointToScreen(area.Location) - New Drawing.Size(window.Location)
+        Return Enumerable.Range(corner.X, area.Width).Any(Function(x) Enumerable.Range(corner.Y, area.Height).Any(Function(y) picture.GetPixel(x, y).GetBrightness() < 0.3))
     End Function
 
 End Module

@@ -107,6 +107,23 @@ Public Class ViewerTests
     End Sub
 
     <Fact>
+    Public Sub ARaceOpenedAfterAnotherKeepsNoneOfItsWideShares()
+        AddSampleDay(NewAppFolder())
+        Using New Site()
+            OnUi(Sub()
+                     Dim f As frm01Main = Viewer()
+                     OpenRace(f, 1)
+                     Assert.NotEqual(0, Mod_01_PublicDim.rituWide(1, 385))
+                     Messages(Sub() f.buttRace(1).PerformClick())
+                     ' Race 1 was read at 15:00 (360) and 15:25 (385), race 2 only later.
+                     For tarNo As Integer = 1 To 8
+                         Assert.Equal({0.0F, 0.0F}, {Mod_01_PublicDim.rituWide(tarNo, 360), Mod_01_PublicDim.rituWide(tarNo, 385)})
+                     Next
+                 End Sub)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub GridFigureAndComparisonRedrawTheSharesGridWithThresholdColours()
         AddSampleDay(NewAppFolder())
         Using New Site()
@@ -169,6 +186,31 @@ Public Class ViewerTests
                      Assert.Equal("4", f.DataGridView2.Item(3, 0).Value)
                      Assert.Equal("2.7", f.DataGridView3.Item(5, 1).Value)
                      Assert.NotSame(before, f.PictureBox1.Image)
+                 End Sub)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ClickingALegendEntryChoosesItsBetTypeAndBesideTheEntriesNothing()
+        AddSampleDay(NewAppFolder())
+        Using New Site()
+            OnUi(Sub()
+                     Dim f As frm01Main = Viewer()
+                     OpenRace(f, 1)
+                     Assert.Equal("全式別一覧(単一馬)", f.ComboBox7.Text)
+                     ClickAt(f.PictureBox2, 250, 25)
+                     Assert.Equal("三連単", f.ComboBox9.Text)
+                     Dim before As Image = f.PictureBox1.Image
+                     ClickAt(f.PictureBox2, 170, 5)
+                     Assert.Equal("ワイド", f.ComboBox9.Text)
+                     Assert.NotSame(before, f.PictureBox1.Image)
+
+                     ' Below ワイド, and the explanatory text from x 320 on.
+                     before = f.PictureBox1.Image
+                     ClickAt(f.PictureBox2, 170, 25)
+                     ClickAt(f.PictureBox2, 330, 5)
+                     Assert.Equal("ワイド", f.ComboBox9.Text)
+                     Assert.Same(before, f.PictureBox1.Image)
                  End Sub)
         End Using
     End Sub
@@ -367,11 +409,14 @@ Public Class ViewerTests
                      Assert.Equal("1番", kanri.ComboBox1.Text)
 
                      kanri.Button1.PerformClick()
-                     Assert.Equal(f.Size, TakeJpeg(work))
+                     Dim picture As Bitmap = TakeJpeg(work)
+                     Assert.Equal(f.Size, picture.Size)
+                     ' The picture shows the window's controls: runner 1's name in the shares grid.
+                     Assert.True(ShowsText(picture, f, f.DataGridView1, f.DataGridView1.GetCellDisplayRectangle(2, 0, False)))
 
                      ' Runner 1, first in win share at its last reading, finished second.
                      kanri.Button2.PerformClick()
-                     Assert.Equal(f.Size, TakeJpeg(work))
+                     Assert.Equal(f.Size, TakeJpeg(work).Size)
                      Assert.Equal("12/25(金) 金沢競馬 1R" & vbCrLf & "1番(単勝1人気)の得票率の推移" & vbCrLf & "結果は2着でした" & vbCrLf & "#地方競馬 #オッズ", Clipboard.GetText())
                  End Sub)
         End Using
