@@ -153,8 +153,9 @@ Module Mod_02_PublicFunction
     End Sub
 
     ''' <summary>
-    ''' Downloads the page as UTF-8 text into strHtml. Returns False, with strHtml empty, when the download fails. The
-    ''' environment variable KEIBA_WEB_BASE, when set, replaces the site's base address.
+    ''' Downloads the page as UTF-8 text into strHtml. Returns False, with strHtml empty, when the
+    ''' download fails. The environment variable KEIBA_WEB_BASE, when set, replaces the site's base
+    ''' address.
     ''' </summary>
     Public Function GetHttpSSL(ByVal strURL As String) As Boolean
         Dim strBase As String = Environment.GetEnvironmentVariable("KEIBA_WEB_BASE")

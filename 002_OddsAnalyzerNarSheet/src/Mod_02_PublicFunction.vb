@@ -149,8 +149,9 @@ Module Mod_02_PublicFunction
     End Function
 
     ''' <summary>
-    ''' Downloads the page as UTF-8 text into strHtml. Returns False, with strHtml empty, when the download fails. The
-    ''' environment variable KEIBA_WEB_BASE, when set, replaces the site's base address.
+    ''' Downloads the page as UTF-8 text into strHtml. Returns False, with strHtml empty, when the
+    ''' download fails. The environment variable KEIBA_WEB_BASE, when set, replaces the site's base
+    ''' address.
     ''' </summary>
     Public Function GetHttpSSL(strURL As String) As Boolean
         Dim strBase As String = Environment.GetEnvironmentVariable("KEIBA_WEB_BASE")

@@ -66,8 +66,9 @@ Public Class frm01Main
     Private Sub PictureBox2_MouseClick(sender As Object, e As MouseEventArgs) Handles PictureBox2.MouseClick
         Dim entries(,) As String = {{"単勝", "複勝"}, {"馬複", "馬単"}, {"ワイド", ""}, {"三連複", "三連単"}}
         If R_no = 0 Or e.X < 0 Or e.X >= 320 Or e.Y < 0 Or e.Y >= 40 Then Exit Sub
-        If entries(e.X \ 80, e.Y \ 20) = "" Then Exit Sub
-        ComboBox9.Text = entries(e.X \ 80, e.Y \ 20)
+        Dim entry As String = entries(e.X \ 80, e.Y \ 20)
+        If entry = "" Then Exit Sub
+        ComboBox9.Text = entry
         pDrawGraph()
     End Sub
 
