@@ -148,8 +148,11 @@ Module Mod_02_PublicFunction
 
         frm01Main.DrawToBitmap(pict, New Rectangle(0, 0, frm01Main.Width, frm01Main.Height))
 
-        pict.Save(strFileName & ".jpg", System.Drawing.Imaging.ImageFormat.Jpeg)
-        pict.Dispose()
+        Try
+            pict.Save(strFileName & ".jpg", System.Drawing.Imaging.ImageFormat.Jpeg)
+        Finally
+            pict.Dispose()
+        End Try
     End Sub
 
     ''' <summary>

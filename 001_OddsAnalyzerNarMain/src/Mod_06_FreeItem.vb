@@ -2,9 +2,12 @@ Friend Module Mod_06_FreeItem
     Public Sub subSinmpleFrm01MainToJpeg()
         ' Hidden so the saved image omits it; shown again only when booKanri is True.
         frm01Main.ToolStripButton2.Visible = False
-        F_outForm01MainToJpeg("C:\VB\Shop\TwitterZenba\oddsFrm01Main")
-        If booKanri = True Then
-            frm01Main.ToolStripButton2.Visible = True
-        End If
+        Try
+            F_outForm01MainToJpeg("C:\VB\Shop\TwitterZenba\oddsFrm01Main")
+        Finally
+            If booKanri = True Then
+                frm01Main.ToolStripButton2.Visible = True
+            End If
+        End Try
     End Sub
 End Module

@@ -142,8 +142,12 @@ Module Mod_02_PublicFunction
         frm01Main.DrawToBitmap(bmp, New Rectangle(0, 0, frm01Main.Width, frm01Main.Height))
 
         ' ".jpg" is appended, so pass strFileName without an extension.
-        bmp.Save(strFileName & ".jpg", System.Drawing.Imaging.ImageFormat.Jpeg)
-        bmp.Dispose()
+        Try
+            bmp.Save(strFileName & ".jpg", System.Drawing.Imaging.ImageFormat.Jpeg)
+            run = True
+        Finally
+            bmp.Dispose()
+        End Try
 
         Return run
     End Function

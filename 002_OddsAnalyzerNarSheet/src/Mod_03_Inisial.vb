@@ -126,10 +126,11 @@ Module Mod_03_Inisial
             For Each file As String In F
                 Dim yymmdd As String
                 Dim datA As Date
-                Dim IX As Integer = InStr(1, file, "Odds")
-                ' The file name must carry yyMMdd immediately before the first "Odds" in the full
-                ' path. For example, 250412OddsFile.nar gives "2025/04/12". If the path has no
-                ' "Odds", IX is 0 and Mid gets a negative start.
+                Dim IX As Integer = InStrRev(file, "Odds")
+                ' The file name must carry yyMMdd immediately before "Odds". For example,
+                ' 250412OddsFile.nar gives "2025/04/12". A file whose name has no "Odds" is no day
+                ' file and is skipped, even when a folder on its path has one.
+                If IX < InStrRev(file, IO.Path.DirectorySeparatorChar) Then Continue For
                 yymmdd = "20" & Mid(file, IX - 6, 2) & "/" & Mid(file, IX - 4, 2) & "/" & Mid(file, IX - 2, 2)
                 datA = yymmdd
                 frm01Main.ComboBox1.Items.Add(Format(datA, "yyyy/MM/dd(ddd)"))

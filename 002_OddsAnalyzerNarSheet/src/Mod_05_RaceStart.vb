@@ -120,6 +120,9 @@ Module Mod_05_RaceStart
         Exit Sub
 L2:
         On Error GoTo 0
+        ' What the error left open is closed, so that the next race can open them again.
+        If dbRs01.State = ADODB.ObjectStateEnum.adStateOpen Then dbRs01.Close()
+        If dbCon01.State = ADODB.ObjectStateEnum.adStateOpen Then dbCon01.Close()
         MsgBox("Error-subRaceStart")
     End Sub
 

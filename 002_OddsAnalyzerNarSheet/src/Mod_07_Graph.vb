@@ -376,7 +376,8 @@ Module Mod_07_Graph
 
         gra1.Dispose()
 
-        ' bitMap1 is not disposed because PictureBox1 keeps drawing it.
+        ' bitMap1 is not disposed because PictureBox1 keeps drawing it; the graph it replaces is.
+        If frm01Main.PictureBox1.Image IsNot Nothing Then frm01Main.PictureBox1.Image.Dispose()
         frm01Main.PictureBox1.Image = bitMap1
 
         ' The legend in PictureBox2 is shown only in the all-types mode.

@@ -414,7 +414,7 @@ Module Mod_08_WriteGridNouryoku
             ' Columns are found by header text. Any other column headed "差" would be coloured with
             ' these bands too.
             If frm01Main.DataGridView3.Columns(sabunCol).HeaderText = "差" Then
-                For tmpRow As Integer = 0 To R_tousuu(0, R_no) - 1
+                For tmpRow As Integer = 0 To R_tousuu(0, tarRno) - 1
                     If frm01Main.DataGridView3.Item(sabunCol, tmpRow).Value <> "" And frm01Main.DataGridView3.Item(sabunCol, tmpRow).Value <> "-" Then
                         ' The cell holds a "#0.0" string. It is converted back to Single with the
                         ' current culture before the band comparison.

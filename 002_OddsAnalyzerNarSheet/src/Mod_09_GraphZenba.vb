@@ -331,6 +331,7 @@ Module Mod_09_GraphZenba
         objGrp.Dispose()   'Graphicsオブジェクトのリソースを解放する
 
         '作成したImageをPictureBoxに表示する(objBitmap)
+        If frm01Main.PictureBox1.Image IsNot Nothing Then frm01Main.PictureBox1.Image.Dispose()
         frm01Main.PictureBox1.Image = objBitmap
 
         ' PictureBox2 is shown only in the single-runner all-bet-types mode. In every other mode

@@ -91,10 +91,12 @@ Err_Handler:
         frm01Main.DataGridView5.Columns(W_col).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
         frm01Main.DataGridView5.Item(W_col, 0).Value = Format(haraihukusyo(1), "#,##0円")
         frm01Main.DataGridView5.Item(W_col, 1).Value = Format(haraihukusyo(2), "#,##0円")
-        ' The third row is written only for a positive third place payout. Zero leaves that cell
-        ' unwritten.
+        ' The third row shows a payout only for a positive third place payout. Zero blanks that
+        ' cell, which may still hold an earlier race's payout.
         If haraihukusyo(3) > 0 Then
             frm01Main.DataGridView5.Item(W_col, 2).Value = Format(haraihukusyo(3), "#,##0円")
+        Else
+            frm01Main.DataGridView5.Item(W_col, 2).Value = ""
         End If
 
         W_col = W_col + 1
@@ -192,6 +194,8 @@ Err_Handler:
         frm01Main.DataGridView4.Item(W_col, 1).Value = strhukusyo(2)
         If haraihukusyo(3) > 0 Then
             frm01Main.DataGridView4.Item(W_col, 2).Value = strhukusyo(3)
+        Else
+            frm01Main.DataGridView4.Item(W_col, 2).Value = ""
         End If
 
         W_col = W_col + 1
@@ -201,6 +205,8 @@ Err_Handler:
         frm01Main.DataGridView4.Item(W_col, 1).Value = Format(haraihukusyo(2), "#,##0円")
         If haraihukusyo(3) > 0 Then
             frm01Main.DataGridView4.Item(W_col, 2).Value = Format(haraihukusyo(3), "#,##0円")
+        Else
+            frm01Main.DataGridView4.Item(W_col, 2).Value = ""
         End If
 
         W_col = W_col + 1
@@ -487,8 +493,8 @@ Err_Handler:
 
         W_cnt = InStr(W_cnt2 + 1, W_strMsg, ">")
         W_cnt2 = InStr(W_cnt + 1, W_strMsg, "<BR")
-        ' When no second "<BR" follows there are only two place entries, and strhukusyo(3) is not
-        ' assigned here.
+        ' When no second "<BR" follows there are only two place entries, and strhukusyo(3) is
+        ' emptied.
         If W_cnt2 > 0 Then
             W_strSub = Mid(W_strMsg, W_cnt + 1, W_cnt2 - W_cnt - 1)
             strhukusyo(2) = W_strSub
@@ -500,6 +506,7 @@ Err_Handler:
         Else
             W_strSub = Mid(W_strMsg, W_cnt + 1, 2)
             strhukusyo(2) = W_strSub
+            strhukusyo(3) = ""
         End If
 
         iFrom = InStr(iFrom + 1, strHtml, "<td")
@@ -514,8 +521,8 @@ Err_Handler:
 
         W_cnt = InStr(W_cnt2 + 1, W_strMsg, ">")
         W_cnt2 = InStr(W_cnt + 1, W_strMsg, "<BR")
-        ' Same two-or-three split as the horse numbers. In that case haraihukusyo(3) is not
-        ' assigned, and the grids test it for a positive value before showing a third row.
+        ' Same two-or-three split as the horse numbers. With two entries haraihukusyo(3) is 0, and
+        ' the grids test it for a positive value before showing a third row.
         If W_cnt2 > 0 Then
             W_strSub = Mid(W_strMsg, W_cnt + 1, W_cnt2 - W_cnt - 1)
             W_strSub = Replace(W_strSub, "円", "")
@@ -530,6 +537,7 @@ Err_Handler:
             W_strSub = Mid(W_strMsg, W_cnt + 1, 10)
             W_strSub = Replace(W_strSub, "円", "")
             haraihukusyo(2) = CInt(W_strSub)
+            haraihukusyo(3) = 0
         End If
         '
         '馬複

@@ -40,10 +40,11 @@ Module Mod_12_OddsRead
             m_tarTime1 = F_calTimeNoToTime(TimeNo02)
             ' New times go to index 0, so each list is newest first. ComboBox6 gets the entry but
             ' keeps its current selection.
-            frm01Main.ComboBox3.Items.Insert(0, Format(m_tarTime1, "HH:mm"))
+            ' A slot read before is in the lists already, as subRaceStart filled them.
+            If Not frm01Main.ComboBox3.Items.Contains(Format(m_tarTime1, "HH:mm")) Then frm01Main.ComboBox3.Items.Insert(0, Format(m_tarTime1, "HH:mm"))
             frm01Main.ComboBox3.Text = Format(m_tarTime1, "HH:mm")
-            frm01Main.ComboBox6.Items.Insert(0, Format(m_tarTime1, "HH:mm"))
-            frm01Main.ComboBox11.Items.Insert(0, Format(m_tarTime1, "HH:mm"))
+            If Not frm01Main.ComboBox6.Items.Contains(Format(m_tarTime1, "HH:mm")) Then frm01Main.ComboBox6.Items.Insert(0, Format(m_tarTime1, "HH:mm"))
+            If Not frm01Main.ComboBox11.Items.Contains(Format(m_tarTime1, "HH:mm")) Then frm01Main.ComboBox11.Items.Insert(0, Format(m_tarTime1, "HH:mm"))
             frm01Main.ComboBox11.Text = Format(m_tarTime1, "HH:mm")
 
 
@@ -413,6 +414,9 @@ Err_Sub:
         Exit Sub
 Err_Sub:
         On Error GoTo 0
+        ' What the error left open is closed, so that the next read can open them again.
+        If dbRs01.State = ObjectStateEnum.adStateOpen Then dbRs01.Close()
+        If dbCon01.State = ObjectStateEnum.adStateOpen Then dbCon01.Close()
         MsgBox("Error-pWriteDB")
     End Sub
     '--------------------------------------------------------------------------
@@ -455,11 +459,10 @@ Err_Sub:
                 zyuniTansyo8(i) = rituTansyo(i, tarTimeNo)
                 For j = i + 1 To R_tousuu(tarZyoNo, tarRno)
                     If rituTansyo(i, tarTimeNo) = rituTansyo(j, tarTimeNo) Then
-                        ' Ties are broken before ranking because Array.IndexOf returns the first
-                        ' matching horse. When this horse's ratio equals a later horse's, 0.05 is
-                        ' added to this one, so it ranks above the later horse. For example,
-                        ' horses 2 and 5 both at 0.12 become 0.17 and 0.12.
-                        zyuniTansyo8(i) = rituTansyo(i, tarTimeNo) + 0.05
+                        ' A tie keeps the ratio as it is: the ranking below takes each horse it
+                        ' ranks out of the search, so of horses 2 and 5 both at 0.12, horse 2
+                        ' ranks first and horse 5 next, and no third horse is passed.
+                        zyuniTansyo8(i) = rituTansyo(i, tarTimeNo)
                         Exit For
                     End If
                 Next j
@@ -485,11 +488,13 @@ Err_Sub:
             If zyuniTansyo7(R_tousuu(tarZyoNo, tarRno) - i) > -100 Then
                 ' zyuniTansyo7 is sorted ascending, so reading it from the end gives the largest
                 ' value first. Rank i then goes to the horse whose value in zyuniTansyo8 matches
-                ' it. zyuniTansyo8 is 1-based, with index 0 left at 0, so IndexOf returns the
-                ' horse number directly.
-                zyuniTansyo9(i) = Array.IndexOf(zyuniTansyo8, zyuniTansyo7(R_tousuu(tarZyoNo, tarRno) - i))
+                ' it. zyuniTansyo8 is 1-based, with index 0 left at 0, so IndexOf from index 1
+                ' returns the horse number directly. The ranked horse is then set to -100, so a
+                ' horse tied with it is found for the next rank.
+                zyuniTansyo9(i) = Array.IndexOf(zyuniTansyo8, zyuniTansyo7(R_tousuu(tarZyoNo, tarRno) - i), 1)
                 zyuniTansyo( _
                     zyuniTansyo9(i), tarTimeNo) = i
+                zyuniTansyo8(zyuniTansyo9(i)) = -100
             Else
                 zyuniTansyo9(i) = 0
             End If
@@ -501,7 +506,7 @@ Err_Sub:
                 zyuniTansyo8(i) = rituHukusyo(i, tarTimeNo)
                 For j = i + 1 To R_tousuu(tarZyoNo, tarRno)
                     If rituHukusyo(i, tarTimeNo) = rituHukusyo(j, tarTimeNo) Then
-                        zyuniTansyo8(i) = rituHukusyo(i, tarTimeNo) + 0.05
+                        zyuniTansyo8(i) = rituHukusyo(i, tarTimeNo)
                         Exit For
                     End If
                 Next j
@@ -523,9 +528,10 @@ Err_Sub:
 
         For i = 1 To R_tousuu(tarZyoNo, tarRno)
             If zyuniTansyo7(R_tousuu(tarZyoNo, tarRno) - i) > -100 Then
-                zyuniTansyo9(i) = Array.IndexOf(zyuniTansyo8, zyuniTansyo7(R_tousuu(tarZyoNo, tarRno) - i))
+                zyuniTansyo9(i) = Array.IndexOf(zyuniTansyo8, zyuniTansyo7(R_tousuu(tarZyoNo, tarRno) - i), 1)
                 zyuniHukusyo( _
                     zyuniTansyo9(i), tarTimeNo) = i
+                zyuniTansyo8(zyuniTansyo9(i)) = -100
             Else
                 zyuniTansyo9(i) = 0
             End If
@@ -537,7 +543,7 @@ Err_Sub:
                 zyuniTansyo8(i) = rituWide(i, tarTimeNo)
                 For j = i + 1 To R_tousuu(tarZyoNo, tarRno)
                     If rituWide(i, tarTimeNo) = rituWide(j, tarTimeNo) Then
-                        zyuniTansyo8(i) = rituWide(i, tarTimeNo) + 0.05
+                        zyuniTansyo8(i) = rituWide(i, tarTimeNo)
                         Exit For
                     End If
                 Next j
@@ -559,9 +565,10 @@ Err_Sub:
 
         For i = 1 To R_tousuu(tarZyoNo, tarRno)
             If zyuniTansyo7(R_tousuu(tarZyoNo, tarRno) - i) > -100 Then
-                zyuniTansyo9(i) = Array.IndexOf(zyuniTansyo8, zyuniTansyo7(R_tousuu(tarZyoNo, tarRno) - i))
+                zyuniTansyo9(i) = Array.IndexOf(zyuniTansyo8, zyuniTansyo7(R_tousuu(tarZyoNo, tarRno) - i), 1)
                 zyuniWide( _
                     zyuniTansyo9(i), tarTimeNo) = i
+                zyuniTansyo8(zyuniTansyo9(i)) = -100
             Else
                 zyuniTansyo9(i) = 0
             End If
@@ -574,8 +581,8 @@ Err_Sub:
         zyuniTansyo1 = R_tousuu(tarZyoNo, tarRno)
         For i = 1 To zyuniTansyo1
             ' Presence for these bet types is decided by win odds, not by the ratio. A horse with
-            ' win odds takes part even if its ratio for this type is 0. No 0.05 tie adjustment is
-            ' applied here.
+            ' win odds takes part even if its ratio for this type is 0, and horses tied at 0 rank
+            ' in horse-number order.
             If oddsTansyo(i, 0) > 0 Then
                 zyuniTansyo7(i - 1) = rituUmaHuku(i, tarTimeNo)
                 zyuniTansyo8(i) = rituUmaHuku(i, tarTimeNo)
@@ -589,9 +596,10 @@ Err_Sub:
 
         For i = 1 To R_tousuu(tarZyoNo, tarRno)
             If zyuniTansyo7(R_tousuu(tarZyoNo, tarRno) - i) > -100 Then
-                zyuniTansyo9(i) = Array.IndexOf(zyuniTansyo8, zyuniTansyo7(R_tousuu(tarZyoNo, tarRno) - i))
+                zyuniTansyo9(i) = Array.IndexOf(zyuniTansyo8, zyuniTansyo7(R_tousuu(tarZyoNo, tarRno) - i), 1)
                 zyuniUmaHuku( _
                     zyuniTansyo9(i), tarTimeNo) = i
+                zyuniTansyo8(zyuniTansyo9(i)) = -100
             Else
                 zyuniTansyo9(i) = 0
             End If
@@ -612,9 +620,10 @@ Err_Sub:
 
         For i = 1 To R_tousuu(tarZyoNo, tarRno)
             If zyuniTansyo7(R_tousuu(tarZyoNo, tarRno) - i) > -100 Then
-                zyuniTansyo9(i) = Array.IndexOf(zyuniTansyo8, zyuniTansyo7(R_tousuu(tarZyoNo, tarRno) - i))
+                zyuniTansyo9(i) = Array.IndexOf(zyuniTansyo8, zyuniTansyo7(R_tousuu(tarZyoNo, tarRno) - i), 1)
                 zyuniUmaTan( _
                     zyuniTansyo9(i), tarTimeNo) = i
+                zyuniTansyo8(zyuniTansyo9(i)) = -100
             Else
                 zyuniTansyo9(i) = 0
             End If
@@ -636,9 +645,10 @@ Err_Sub:
 
         For i = 1 To R_tousuu(tarZyoNo, tarRno)
             If zyuniTansyo7(R_tousuu(tarZyoNo, tarRno) - i) > -100 Then
-                zyuniTansyo9(i) = Array.IndexOf(zyuniTansyo8, zyuniTansyo7(R_tousuu(tarZyoNo, tarRno) - i))
+                zyuniTansyo9(i) = Array.IndexOf(zyuniTansyo8, zyuniTansyo7(R_tousuu(tarZyoNo, tarRno) - i), 1)
                 zyuniSanrenHuku( _
                     zyuniTansyo9(i), tarTimeNo) = i
+                zyuniTansyo8(zyuniTansyo9(i)) = -100
             Else
                 zyuniTansyo9(i) = 0
             End If
@@ -660,9 +670,10 @@ Err_Sub:
 
         For i = 1 To R_tousuu(tarZyoNo, tarRno)
             If zyuniTansyo7(R_tousuu(tarZyoNo, tarRno) - i) > -100 Then
-                zyuniTansyo9(i) = Array.IndexOf(zyuniTansyo8, zyuniTansyo7(R_tousuu(tarZyoNo, tarRno) - i))
+                zyuniTansyo9(i) = Array.IndexOf(zyuniTansyo8, zyuniTansyo7(R_tousuu(tarZyoNo, tarRno) - i), 1)
                 zyuniSanrenTan( _
                     zyuniTansyo9(i), tarTimeNo) = i
+                zyuniTansyo8(zyuniTansyo9(i)) = -100
             Else
                 zyuniTansyo9(i) = 0
             End If
@@ -752,9 +763,9 @@ Err_Sub:
                     zyuniTansyo6 = zyuniTansyo6 + zyuniTansyo9(zyuniTansyo3)
                 End If
             Next zyuniTansyo3
-            ' If no horse has a nonzero ratio for this bet type, the whole sub exits. The
-            ' remaining bet types in the 1 to 7 loop also get no scores.
-            If zyuniTansyo5 = 0 Then Exit Sub
+            ' If no horse has a nonzero ratio for this bet type, it gets no scores and the loop
+            ' goes on to the next bet type.
+            If zyuniTansyo5 = 0 Then Continue For
 
             ' Mean and standard deviation use only nonzero ratios and divide by the count, so this
             ' is a population deviation. For example, ratios 0.5, 0.3 and 0.2 give mean 0.3333 and
@@ -795,6 +806,8 @@ Err_Sub:
                     ' yields NaN rather than raising an error.
                     zyuniTansyo4(zyuniTansyo3) = _
                         CSng(zyuniTansyo7(zyuniTansyo3) * 10 / zyuniTansyo6 + 50)
+                Else
+                    zyuniTansyo4(zyuniTansyo3) = 0
                 End If
 
                 Select Case zyuniTansyo2

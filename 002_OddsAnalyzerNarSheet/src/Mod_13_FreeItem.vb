@@ -25,8 +25,11 @@ Module Mod_13_FreeItem
         DeleteFolder("C:\VB\Shop\TwitterZenba")
         ' Hidden so the button is left out of the saved picture.
         frm01Main.ToolStripButton3.Visible = False
-        F_outForm01MainToJpeg("C:\VB\Shop\TwitterZenba\oddsFrm01Main")
-        If booKanri = True Then frm01Main.ToolStripButton3.Visible = True
+        Try
+            F_outForm01MainToJpeg("C:\VB\Shop\TwitterZenba\oddsFrm01Main")
+        Finally
+            If booKanri = True Then frm01Main.ToolStripButton3.Visible = True
+        End Try
 
         strText = ""
         Using sr As New IO.StreamReader("C:\VB\Shop\motoTxt\Odds\Twitter時系列グラフ.txt", System.Text.Encoding.UTF8)
@@ -69,8 +72,11 @@ Module Mod_13_FreeItem
 
     Sub subSinmpleFrm01MainToJpeg()
         frm01Main.ToolStripButton3.Visible = False
-        F_outForm01MainToJpeg("C:\VB\Shop\TwitterZenba\oddsFrm01Main")
-        If booKanri = True Then frm01Main.ToolStripButton3.Visible = True
+        Try
+            F_outForm01MainToJpeg("C:\VB\Shop\TwitterZenba\oddsFrm01Main")
+        Finally
+            If booKanri = True Then frm01Main.ToolStripButton3.Visible = True
+        End Try
     End Sub
 
 End Module

@@ -32,6 +32,11 @@ Namespace ADODB
         adParamInput = 1
     End Enum
 
+    Public Enum ObjectStateEnum
+        adStateClosed = 0
+        adStateOpen = 1
+    End Enum
+
     Public Class Connection
         Public Property ConnectionString As String = ""
         Public Property CommandTimeout As Integer = 30
@@ -52,6 +57,12 @@ Namespace ADODB
             Db.Close()
             Db = Nothing
         End Sub
+
+        Public ReadOnly Property State As Integer
+            Get
+                Return If(Db Is Nothing, ObjectStateEnum.adStateClosed, ObjectStateEnum.adStateOpen)
+            End Get
+        End Property
     End Class
 
     Public Class Parameter
@@ -174,6 +185,12 @@ Namespace ADODB
             rows.Clear()
             rowIds.Clear()
         End Sub
+
+        Public ReadOnly Property State As Integer
+            Get
+                Return If(isOpen, ObjectStateEnum.adStateOpen, ObjectStateEnum.adStateClosed)
+            End Get
+        End Property
 
         Public ReadOnly Property RecordCount As Integer
             Get

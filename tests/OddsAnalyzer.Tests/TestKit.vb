@@ -28,10 +28,11 @@ Module TestKit
 
     ''' <summary>
     ''' A new app folder, &lt;XDG_CONFIG_HOME&gt;/oddsAnalNar, with an empty OddsAnaIni.mdb and a DB
-    ''' folder, as the README's steps make it.
+    ''' folder, as the README's steps make it. Its path has "Odds" in a folder name, as a user's
+    ''' may.
     ''' </summary>
     Function NewAppFolder() As String
-        Dim home As String = Path.Combine(Path.GetTempPath(), "oddsTest" & Guid.NewGuid().ToString("N"))
+        Dim home As String = Path.Combine(Path.GetTempPath(), "OddsTest" & Guid.NewGuid().ToString("N"))
         Dim app As String = Path.Combine(home, "oddsAnalNar")
         Directory.CreateDirectory(Path.Combine(app, "DB"))
         Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", home)

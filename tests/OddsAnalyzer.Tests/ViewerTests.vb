@@ -41,6 +41,8 @@ Public Class ViewerTests
     Public Sub StartWithoutTodaysFileTellsSoAndLoadsTheLastListedDay()
         Dim app As String = NewAppFolder()
         AddSampleDay(app)
+        ' A file in the DB folder that is no day file is left out of the list.
+        File.WriteAllText(Path.Combine(app, "DB", "memo.nar"), "")
         OnUi(Sub()
                  Dim f As frm01Main = Viewer()
                  Dim shown As List(Of String) = Messages(Sub() f.Show())
@@ -119,6 +121,41 @@ Public Class ViewerTests
                      For tarNo As Integer = 1 To 8
                          Assert.Equal({0.0F, 0.0F}, {Mod_01_PublicDim.rituWide(tarNo, 360), Mod_01_PublicDim.rituWide(tarNo, 385)})
                      Next
+                 End Sub)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ARaceWithTwoPlacesOpenedAfterOneWithThreeShowsNoThirdPlace()
+        AddSampleDay(NewAppFolder())
+        Using site As New Site()
+            Dim page As String = File.ReadAllText(Path.Combine(site.Pages, "RaceMarkTable", "20201225_22_1.html"))
+            File.WriteAllText(Path.Combine(site.Pages, "RaceMarkTable", "20201225_22_2.html"), page.Replace("<td>3<BR>1<BR>5</td><td>190円<BR>130円<BR>240円</td>", "<td>3<BR>1</td><td>190円<BR>130円</td>"))
+            OnUi(Sub()
+                     Dim f As frm01Main = Viewer()
+                     OpenRace(f, 1)
+                     Assert.Equal({"5", "240円"}, {f.DataGridView5.Item(4, 2).Value, f.DataGridView5.Item(5, 2).Value})
+                     Assert.Empty(Messages(Sub() f.buttRace(1).PerformClick()))
+                     Assert.Equal({"190円", "130円"}, {f.DataGridView5.Item(5, 0).Value, f.DataGridView5.Item(5, 1).Value})
+                     For Each grid As DataGridView In {f.DataGridView5, f.DataGridView4}
+                         Assert.Equal({"", ""}, {grid.Item(4, 2).Value, grid.Item(5, 2).Value})
+                     Next
+                 End Sub)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ARaceThatFailsToOpenLeavesTheNextOneOpening()
+        Dim day As String = AddSampleDay(NewAppFolder())
+        Using New Site()
+            OnUi(Sub()
+                     Dim f As frm01Main = Viewer()
+                     OpenRace(f, 2)
+                     ' Race 2's readings are gone from the day file after its button was made.
+                     Execute(day, "DELETE FROM T_ReadOdds WHERE R_code = '" & Race2 & "'")
+                     Assert.Equal({"Error-subRaceStart"}, Messages(Sub() f.buttRace(1).PerformClick()))
+                     Assert.Empty(Messages(Sub() f.buttRace(0).PerformClick()))
+                     Assert.Equal("金沢 1R D1400m 発走15:30 ジングルベル賞", f.Label4.Text)
                  End Sub)
         End Using
     End Sub
@@ -265,7 +302,8 @@ Public Class ViewerTests
             Assert.Equal(1 / CDbl(odds(i)(1)) / total, CDbl(shares(i)(1)), 4)
         Next
         Assert.Equal(50, shares.Average(Function(r) CDbl(r(2))), 3)
-        Assert.Equal(1, CDbl(shares(1)(3)))
+        ' Runners 1 and 6 tie at 8.9, just behind runner 5 at 7.3, and rank in number order.
+        Assert.Equal({4, 1, 7, 2, 3, 5, 6, 8}, shares.Select(Function(r) CInt(r(3))))
         Assert.Equal(1, shares.Sum(Function(r) CDbl(r(4))), 3)
         Assert.Equal(1, shares.Sum(Function(r) CDbl(r(5))), 3)
     End Sub
