@@ -339,6 +339,7 @@ Module Mod_07_Graph
         labelText = Format(graphData(0, endTimeNo), "#0.0%")
         gra1.DrawString(labelText, graphFont, Brushes.Black, drawX, drawY)
 
+        graphFont.Dispose()
         graphFont = New System.Drawing.Font("MS UI Gothic", 10, System.Drawing.FontStyle.Regular)
         For j = 1 To 4
             drawY = (scaleY / 2) - 5 - ((scaleY / 10) * j)
@@ -358,9 +359,11 @@ Module Mod_07_Graph
         ' The latest time sits at the right edge, shifted 20 px left so it fits.
         drawX = scaleX - 20
         maxTime = Format(F_calTimeNoToTime(endTimeNo), "HH:mm")
+        graphFont.Dispose()
         graphFont = New System.Drawing.Font("MS UI Gothic", 10, System.Drawing.FontStyle.Bold)
         gra1.DrawString(maxTime, graphFont, Brushes.Black, drawX, drawY)
 
+        graphFont.Dispose()
         graphFont = New System.Drawing.Font("MS UI Gothic", 10, System.Drawing.FontStyle.Regular)
         For j = 1 To 5
             drawX = scaleX - ((scaleX / 6) * j) - 20
@@ -372,6 +375,7 @@ Module Mod_07_Graph
             gra1.DrawString(maxTime, graphFont, Brushes.Black, drawX, drawY)
         Next
 
+        graphFont.Dispose()
         pen1.Dispose()
 
         gra1.Dispose()

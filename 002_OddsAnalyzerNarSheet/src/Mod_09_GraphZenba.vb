@@ -73,11 +73,13 @@ Module Mod_09_GraphZenba
         objGrp.DrawLine(objPen, 0, pic高 / 2, pic幅, pic高 / 2) '直線を描く
 
         For meMri = 1 To 9
+            objPen.Dispose()
             objPen = New Pen(Color.LightGray, 0.5)
             objGrp.DrawLine(objPen, 0, pic高 / 10 * meMri, pic幅, pic高 / 10 * meMri) '直線を描く
         Next meMri
 
         For meMri = 1 To 5
+            objPen.Dispose()
             objPen = New Pen(Color.LightGray, 0.5)
             objGrp.DrawLine(objPen, pic幅 / 6 * meMri, 0, pic幅 / 6 * meMri, pic高) '直線を描く
         Next meMri
@@ -300,6 +302,7 @@ Module Mod_09_GraphZenba
         myFont = New Font("MS UI Gothic", 10, FontStyle.Bold)
         curX = pic幅 + 4
         curY = pic高 / 2 - 5
+        myFont.Dispose()
         myFont = New Font("MS UI Gothic", 10, FontStyle.Regular)
 
         For meMri = 1 To 9
@@ -314,9 +317,11 @@ Module Mod_09_GraphZenba
         curY = pic高 + 2
         curX = pic幅 - 20
         s = Format(F_calTimeNoToTime(bkY1), "HH:mm")
+        myFont.Dispose()
         myFont = New Font("MS UI Gothic", 10, FontStyle.Bold)
         objGrp.DrawString(s, myFont, Brushes.Black, curX, curY)
 
+        myFont.Dispose()
         myFont = New Font("MS UI Gothic", 10, FontStyle.Regular)
         For meMri = 1 To 5
             curX = pic幅 - pic幅 / 6 * meMri - 20
@@ -327,6 +332,7 @@ Module Mod_09_GraphZenba
             objGrp.DrawString(s, myFont, Brushes.Black, curX, curY)
         Next meMri
 
+        myFont.Dispose()
         objPen.Dispose()        '使用したペンのリソースを解放する
         objGrp.Dispose()   'Graphicsオブジェクトのリソースを解放する
 
