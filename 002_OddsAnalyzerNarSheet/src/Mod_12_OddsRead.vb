@@ -457,15 +457,6 @@ Err_Sub:
         For i = 1 To R_tousuu(tarZyoNo, tarRno)
             If rituTansyo(i, tarTimeNo) > 0 Then
                 zyuniTansyo8(i) = rituTansyo(i, tarTimeNo)
-                For j = i + 1 To R_tousuu(tarZyoNo, tarRno)
-                    If rituTansyo(i, tarTimeNo) = rituTansyo(j, tarTimeNo) Then
-                        ' A tie keeps the ratio as it is: the ranking below takes each horse it
-                        ' ranks out of the search, so of horses 2 and 5 both at 0.12, horse 2
-                        ' ranks first and horse 5 next, and no third horse is passed.
-                        zyuniTansyo8(i) = rituTansyo(i, tarTimeNo)
-                        Exit For
-                    End If
-                Next j
             Else
                 ' A horse with no ratio gets -100. That sorts it to the front, it fails the > -100
                 ' test below, and its rank stays 0.
@@ -504,12 +495,6 @@ Err_Sub:
         For i = 1 To R_tousuu(tarZyoNo, tarRno)
             If rituHukusyo(i, tarTimeNo) > 0 Then
                 zyuniTansyo8(i) = rituHukusyo(i, tarTimeNo)
-                For j = i + 1 To R_tousuu(tarZyoNo, tarRno)
-                    If rituHukusyo(i, tarTimeNo) = rituHukusyo(j, tarTimeNo) Then
-                        zyuniTansyo8(i) = rituHukusyo(i, tarTimeNo)
-                        Exit For
-                    End If
-                Next j
             Else
                 zyuniTansyo8(i) = -100
             End If
@@ -541,12 +526,6 @@ Err_Sub:
         For i = 1 To R_tousuu(tarZyoNo, tarRno)
             If rituWide(i, tarTimeNo) > 0 Then
                 zyuniTansyo8(i) = rituWide(i, tarTimeNo)
-                For j = i + 1 To R_tousuu(tarZyoNo, tarRno)
-                    If rituWide(i, tarTimeNo) = rituWide(j, tarTimeNo) Then
-                        zyuniTansyo8(i) = rituWide(i, tarTimeNo)
-                        Exit For
-                    End If
-                Next j
             Else
                 zyuniTansyo8(i) = -100
             End If
