@@ -8,7 +8,7 @@ Module Mod_02_PublicFunction
 
         Dim sTime As Date = Format(Now(), "yyyy/MM/dd") & " 9:00:00"
         Dim calNo As Integer = DateDiff(DateInterval.Minute, sTime, tarDate)
-        F_calTimeNo = Math.Floor(calNo / 1)
+        F_calTimeNo = calNo
     End Function
 
     ''' <summary>
@@ -16,7 +16,7 @@ Module Mod_02_PublicFunction
     ''' </summary>
     Public Function F_calTimeNoToTime(tarTimeNo) As Date
 
-        F_calTimeNoToTime = CDate(Format(R_date, "yyyy/MM/dd") & " 9:00:00").AddMinutes((tarTimeNo + 0) * 1)
+        F_calTimeNoToTime = CDate(Format(R_date, "yyyy/MM/dd") & " 9:00:00").AddMinutes(tarTimeNo)
 
     End Function
 

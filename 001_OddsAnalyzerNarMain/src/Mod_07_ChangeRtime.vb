@@ -31,7 +31,6 @@ Friend Module Mod_07_ChangeRtime
         Call GetHttpSSL(strURL)
 
         '改行コード除去
-        strHtml = strHtml
         '"\t"除去　※""④　スクリプトからの読込でしか必要なし
         strHtml = Replace(strHtml, Chr(9), "")
         strHtml = Replace(strHtml, Chr(10), "")

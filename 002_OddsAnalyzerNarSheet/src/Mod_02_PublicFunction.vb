@@ -9,15 +9,14 @@ Module Mod_02_PublicFunction
         Dim faceDate As Integer '何分差
         baseDate = Format(R_date, "yyyy/MM/dd") & " 9:00:00"
         faceDate = DateDiff(DateInterval.Minute, baseDate, tarDate)
-        ' Dividing by 1 leaves the whole minute count unchanged.
-        F_calTimeNo = Math.Floor(faceDate / 1)
+        F_calTimeNo = faceDate
     End Function
     ''' <summary>
     ''' Inverse of F_calTimeNo: 90 gives 10:30 on R_date, so both shift if R_date changes.
     ''' </summary>
     Public Function F_calTimeNoToTime(tarTimeNo) As Date
 
-        Return CDate(Format(R_date, "yyyy/MM/dd") & " 9:00:00").AddMinutes((tarTimeNo + 0) * 1)
+        Return CDate(Format(R_date, "yyyy/MM/dd") & " 9:00:00").AddMinutes(tarTimeNo)
 
     End Function
 

@@ -387,7 +387,6 @@ Err_Handler:
         If FINISHED = False Then
             Return False
         End If
-        strHtml = strHtml
         ' Spaces are stripped everywhere, inside tags too, so "<td class" becomes "<tdclass". That
         ' is why the searches below look only for a tag prefix such as "<td", "<tr" or "<BR" and
         ' then skip to the next ">".

@@ -1191,7 +1191,6 @@ Err_Sub:
             booHantei = False
             Exit Sub
         End If
-        strHtml = strHtml
         ' Tabs, line breaks, and half- and full-width spaces are removed so that tag searches such
         ' as "<td" match however the page is formatted. Cell text therefore never contains spaces.
         strHtml = Replace(strHtml, vbTab, "")
@@ -1304,7 +1303,6 @@ Err_Sub:
             booHantei = False
             Exit Sub
         End If
-        strHtml = strHtml
         strHtml = Replace(strHtml, vbTab, "")
         strHtml = Replace(strHtml, vbLf, "")
         strHtml = Replace(strHtml, vbCr, "")
@@ -1403,7 +1401,6 @@ Err_Sub:
             booHantei = False
             Exit Sub
         End If
-        strHtml = strHtml
         strHtml = Replace(strHtml, vbTab, "")
         strHtml = Replace(strHtml, vbLf, "")
         strHtml = Replace(strHtml, vbCr, "")
@@ -1499,7 +1496,6 @@ Err_Sub:
             booHantei = False
             Exit Sub
         End If
-        strHtml = strHtml
         strHtml = Replace(strHtml, vbTab, "")
         strHtml = Replace(strHtml, vbLf, "")
         strHtml = Replace(strHtml, vbCr, "")
@@ -1590,7 +1586,6 @@ Err_Sub:
             booHantei = False
             Exit Sub
         End If
-        strHtml = strHtml
         strHtml = Replace(strHtml, vbTab, "")
         strHtml = Replace(strHtml, vbLf, "")
         strHtml = Replace(strHtml, vbCr, "")
@@ -1680,7 +1675,6 @@ Err_Sub:
             booHantei = False
             Exit Sub
         End If
-        strHtml = strHtml
         strHtml = Replace(strHtml, vbTab, "")
         strHtml = Replace(strHtml, vbLf, "")
         strHtml = Replace(strHtml, vbCr, "")
