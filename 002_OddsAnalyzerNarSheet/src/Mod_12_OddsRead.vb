@@ -34,8 +34,8 @@ Module Mod_12_OddsRead
 
         If booHantei = True Then
             Dim m_tarTime1 As Date
-            Dim zyuniTansyo1 As Integer
-            Dim zyuniTansyo2 As Integer
+            Dim tousuu As Integer
+            Dim tarNo As Integer
 
             m_tarTime1 = F_calTimeNoToTime(TimeNo02)
             ' New times go to index 0, so each list is newest first. ComboBox6 gets the entry but
@@ -48,12 +48,12 @@ Module Mod_12_OddsRead
             frm01Main.ComboBox11.Text = Format(m_tarTime1, "HH:mm")
 
 
-            zyuniTansyo1 = R_tousuu(0, R_no)
-            For zyuniTansyo2 = 1 To zyuniTansyo1
+            tousuu = R_tousuu(0, R_no)
+            For tarNo = 1 To tousuu
                 ' Column 0 holds the odds just read and is overwritten on every read. Copying it
                 ' into the slot's column keeps it in the time series.
-                oddsTansyo(zyuniTansyo2, TimeNo02) = oddsTansyo(zyuniTansyo2, 0)
-            Next zyuniTansyo2
+                oddsTansyo(tarNo, TimeNo02) = oddsTansyo(tarNo, 0)
+            Next tarNo
             subWriteGrid(R_no)
             subWriteGridNouryoku(R_no)
             subWriteGraphGrid(R_no)
@@ -93,7 +93,7 @@ Err_Sub:
 
         If booKanri = False Then On Error GoTo Err_Sub
 
-        Dim zyuniTansyo1 As Integer
+        Dim tousuu As Integer
 
 
         ' Set True before any page is read; a failed fetch or no-odds notice on any page sets it
@@ -114,11 +114,11 @@ Err_Sub:
         pOddsTansyo(tarZyoNo, tarRno, tarTimeNo)
 
         'オッズが無いレースを判別
-        zyuniTansyo1 = R_tousuu(tarZyoNo, tarRno)
+        tousuu = R_tousuu(tarZyoNo, tarRno)
         ' booHantei ends True if any horse has win odds above 0, and this overrides a False set by
         ' pOddsTansyo. With zero runners the loop does not run, and booHantei keeps whatever
         ' pOddsTansyo left.
-        For i = 1 To zyuniTansyo1
+        For i = 1 To tousuu
             If oddsTansyo(i, 0) > 0 Then
                 booHantei = True
                 Exit For
@@ -423,15 +423,12 @@ Err_Sub:
     Private Sub pCalZyuni(ByVal tarZyoNo As Integer, ByVal tarRno As Integer, ByVal tarTimeNo As Integer)
         If booKanri = False Then On Error GoTo Err_Sub
 
-        Dim zyuniTansyo1 As Integer
+        Dim tousuu As Integer
         '---------------------
-        Dim zyuniTansyo5 As Integer
-        Dim zyuniTansyo6 As Single
-        Dim zyuniTansyo7() As Single
-        Dim zyuniTansyo8() As Single
-        Dim zyuniTansyo9() As Integer
+        Dim sortedRitu() As Single
+        Dim umaRitu() As Single
+        Dim rankUmaNo() As Integer
 
-        zyuniTansyo5 = 0
         '---------------------
         For i = 0 To 18
             ' Ranks are cleared for every time slot, not only tarTimeNo. Only the slot just read
@@ -450,106 +447,106 @@ Err_Sub:
         '確率順位
         '---------------------
 
-        ReDim zyuniTansyo7(R_tousuu(tarZyoNo, tarRno) - 1)
-        ReDim zyuniTansyo8(R_tousuu(tarZyoNo, tarRno))
-        ReDim zyuniTansyo9(R_tousuu(tarZyoNo, tarRno))
+        ReDim sortedRitu(R_tousuu(tarZyoNo, tarRno) - 1)
+        ReDim umaRitu(R_tousuu(tarZyoNo, tarRno))
+        ReDim rankUmaNo(R_tousuu(tarZyoNo, tarRno))
 
         For i = 1 To R_tousuu(tarZyoNo, tarRno)
             If rituTansyo(i, tarTimeNo) > 0 Then
-                zyuniTansyo8(i) = rituTansyo(i, tarTimeNo)
+                umaRitu(i) = rituTansyo(i, tarTimeNo)
             Else
                 ' A horse with no ratio gets -100. That sorts it to the front, it fails the > -100
                 ' test below, and its rank stays 0.
-                zyuniTansyo8(i) = -100
+                umaRitu(i) = -100
             End If
         Next i
 
-        zyuniTansyo1 = R_tousuu(tarZyoNo, tarRno)
-        For i = 1 To zyuniTansyo1
-            If zyuniTansyo8(i) > 0 Then
-                zyuniTansyo7(i - 1) = zyuniTansyo8(i)
+        tousuu = R_tousuu(tarZyoNo, tarRno)
+        For i = 1 To tousuu
+            If umaRitu(i) > 0 Then
+                sortedRitu(i - 1) = umaRitu(i)
             Else
-                zyuniTansyo7(i - 1) = -100
+                sortedRitu(i - 1) = -100
             End If
         Next i
 
-        Array.Sort(zyuniTansyo7)
+        Array.Sort(sortedRitu)
 
         For i = 1 To R_tousuu(tarZyoNo, tarRno)
-            If zyuniTansyo7(R_tousuu(tarZyoNo, tarRno) - i) > -100 Then
-                ' zyuniTansyo7 is sorted ascending, so reading it from the end gives the largest
-                ' value first. Rank i then goes to the horse whose value in zyuniTansyo8 matches
-                ' it. zyuniTansyo8 is 1-based, with index 0 left at 0, so IndexOf from index 1
+            If sortedRitu(R_tousuu(tarZyoNo, tarRno) - i) > -100 Then
+                ' sortedRitu is sorted ascending, so reading it from the end gives the largest
+                ' value first. Rank i then goes to the horse whose value in umaRitu matches
+                ' it. umaRitu is 1-based, with index 0 left at 0, so IndexOf from index 1
                 ' returns the horse number directly. The ranked horse is then set to -100, so a
                 ' horse tied with it is found for the next rank.
-                zyuniTansyo9(i) = Array.IndexOf(zyuniTansyo8, zyuniTansyo7(R_tousuu(tarZyoNo, tarRno) - i), 1)
+                rankUmaNo(i) = Array.IndexOf(umaRitu, sortedRitu(R_tousuu(tarZyoNo, tarRno) - i), 1)
                 zyuniTansyo( _
-                    zyuniTansyo9(i), tarTimeNo) = i
-                zyuniTansyo8(zyuniTansyo9(i)) = -100
+                    rankUmaNo(i), tarTimeNo) = i
+                umaRitu(rankUmaNo(i)) = -100
             Else
-                zyuniTansyo9(i) = 0
+                rankUmaNo(i) = 0
             End If
         Next i
 
         '---------------------
         For i = 1 To R_tousuu(tarZyoNo, tarRno)
             If rituHukusyo(i, tarTimeNo) > 0 Then
-                zyuniTansyo8(i) = rituHukusyo(i, tarTimeNo)
+                umaRitu(i) = rituHukusyo(i, tarTimeNo)
             Else
-                zyuniTansyo8(i) = -100
+                umaRitu(i) = -100
             End If
         Next i
 
-        zyuniTansyo1 = R_tousuu(tarZyoNo, tarRno)
-        For i = 1 To zyuniTansyo1
-            If zyuniTansyo8(i) > 0 Then
-                zyuniTansyo7(i - 1) = zyuniTansyo8(i)
+        tousuu = R_tousuu(tarZyoNo, tarRno)
+        For i = 1 To tousuu
+            If umaRitu(i) > 0 Then
+                sortedRitu(i - 1) = umaRitu(i)
             Else
-                zyuniTansyo7(i - 1) = -100
+                sortedRitu(i - 1) = -100
             End If
         Next i
 
-        Array.Sort(zyuniTansyo7)
+        Array.Sort(sortedRitu)
 
         For i = 1 To R_tousuu(tarZyoNo, tarRno)
-            If zyuniTansyo7(R_tousuu(tarZyoNo, tarRno) - i) > -100 Then
-                zyuniTansyo9(i) = Array.IndexOf(zyuniTansyo8, zyuniTansyo7(R_tousuu(tarZyoNo, tarRno) - i), 1)
+            If sortedRitu(R_tousuu(tarZyoNo, tarRno) - i) > -100 Then
+                rankUmaNo(i) = Array.IndexOf(umaRitu, sortedRitu(R_tousuu(tarZyoNo, tarRno) - i), 1)
                 zyuniHukusyo( _
-                    zyuniTansyo9(i), tarTimeNo) = i
-                zyuniTansyo8(zyuniTansyo9(i)) = -100
+                    rankUmaNo(i), tarTimeNo) = i
+                umaRitu(rankUmaNo(i)) = -100
             Else
-                zyuniTansyo9(i) = 0
+                rankUmaNo(i) = 0
             End If
         Next i
 
         '---------------------
         For i = 1 To R_tousuu(tarZyoNo, tarRno)
             If rituWide(i, tarTimeNo) > 0 Then
-                zyuniTansyo8(i) = rituWide(i, tarTimeNo)
+                umaRitu(i) = rituWide(i, tarTimeNo)
             Else
-                zyuniTansyo8(i) = -100
+                umaRitu(i) = -100
             End If
         Next i
 
-        zyuniTansyo1 = R_tousuu(tarZyoNo, tarRno)
-        For i = 1 To zyuniTansyo1
-            If zyuniTansyo8(i) > 0 Then
-                zyuniTansyo7(i - 1) = zyuniTansyo8(i)
+        tousuu = R_tousuu(tarZyoNo, tarRno)
+        For i = 1 To tousuu
+            If umaRitu(i) > 0 Then
+                sortedRitu(i - 1) = umaRitu(i)
             Else
-                zyuniTansyo7(i - 1) = -100
+                sortedRitu(i - 1) = -100
             End If
         Next i
 
-        Array.Sort(zyuniTansyo7)
+        Array.Sort(sortedRitu)
 
         For i = 1 To R_tousuu(tarZyoNo, tarRno)
-            If zyuniTansyo7(R_tousuu(tarZyoNo, tarRno) - i) > -100 Then
-                zyuniTansyo9(i) = Array.IndexOf(zyuniTansyo8, zyuniTansyo7(R_tousuu(tarZyoNo, tarRno) - i), 1)
+            If sortedRitu(R_tousuu(tarZyoNo, tarRno) - i) > -100 Then
+                rankUmaNo(i) = Array.IndexOf(umaRitu, sortedRitu(R_tousuu(tarZyoNo, tarRno) - i), 1)
                 zyuniWide( _
-                    zyuniTansyo9(i), tarTimeNo) = i
-                zyuniTansyo8(zyuniTansyo9(i)) = -100
+                    rankUmaNo(i), tarTimeNo) = i
+                umaRitu(rankUmaNo(i)) = -100
             Else
-                zyuniTansyo9(i) = 0
+                rankUmaNo(i) = 0
             End If
         Next i
 
@@ -557,104 +554,104 @@ Err_Sub:
         '複数率
         '---------------------
 
-        zyuniTansyo1 = R_tousuu(tarZyoNo, tarRno)
-        For i = 1 To zyuniTansyo1
+        tousuu = R_tousuu(tarZyoNo, tarRno)
+        For i = 1 To tousuu
             ' Presence for these bet types is decided by win odds, not by the ratio. A horse with
             ' win odds takes part even if its ratio for this type is 0, and horses tied at 0 rank
             ' in horse-number order.
             If oddsTansyo(i, 0) > 0 Then
-                zyuniTansyo7(i - 1) = rituUmaHuku(i, tarTimeNo)
-                zyuniTansyo8(i) = rituUmaHuku(i, tarTimeNo)
+                sortedRitu(i - 1) = rituUmaHuku(i, tarTimeNo)
+                umaRitu(i) = rituUmaHuku(i, tarTimeNo)
             Else
-                zyuniTansyo7(i - 1) = -100
-                zyuniTansyo8(i) = -100
+                sortedRitu(i - 1) = -100
+                umaRitu(i) = -100
             End If
         Next i
 
-        Array.Sort(zyuniTansyo7)
+        Array.Sort(sortedRitu)
 
         For i = 1 To R_tousuu(tarZyoNo, tarRno)
-            If zyuniTansyo7(R_tousuu(tarZyoNo, tarRno) - i) > -100 Then
-                zyuniTansyo9(i) = Array.IndexOf(zyuniTansyo8, zyuniTansyo7(R_tousuu(tarZyoNo, tarRno) - i), 1)
+            If sortedRitu(R_tousuu(tarZyoNo, tarRno) - i) > -100 Then
+                rankUmaNo(i) = Array.IndexOf(umaRitu, sortedRitu(R_tousuu(tarZyoNo, tarRno) - i), 1)
                 zyuniUmaHuku( _
-                    zyuniTansyo9(i), tarTimeNo) = i
-                zyuniTansyo8(zyuniTansyo9(i)) = -100
+                    rankUmaNo(i), tarTimeNo) = i
+                umaRitu(rankUmaNo(i)) = -100
             Else
-                zyuniTansyo9(i) = 0
+                rankUmaNo(i) = 0
             End If
         Next i
 
-        zyuniTansyo1 = R_tousuu(tarZyoNo, tarRno)
-        For i = 1 To zyuniTansyo1
+        tousuu = R_tousuu(tarZyoNo, tarRno)
+        For i = 1 To tousuu
             If oddsTansyo(i, 0) > 0 Then
-                zyuniTansyo7(i - 1) = rituUmaTan(i, tarTimeNo)
-                zyuniTansyo8(i) = rituUmaTan(i, tarTimeNo)
+                sortedRitu(i - 1) = rituUmaTan(i, tarTimeNo)
+                umaRitu(i) = rituUmaTan(i, tarTimeNo)
             Else
-                zyuniTansyo7(i - 1) = -100
-                zyuniTansyo8(i) = -100
+                sortedRitu(i - 1) = -100
+                umaRitu(i) = -100
             End If
         Next i
 
-        Array.Sort(zyuniTansyo7)
+        Array.Sort(sortedRitu)
 
         For i = 1 To R_tousuu(tarZyoNo, tarRno)
-            If zyuniTansyo7(R_tousuu(tarZyoNo, tarRno) - i) > -100 Then
-                zyuniTansyo9(i) = Array.IndexOf(zyuniTansyo8, zyuniTansyo7(R_tousuu(tarZyoNo, tarRno) - i), 1)
+            If sortedRitu(R_tousuu(tarZyoNo, tarRno) - i) > -100 Then
+                rankUmaNo(i) = Array.IndexOf(umaRitu, sortedRitu(R_tousuu(tarZyoNo, tarRno) - i), 1)
                 zyuniUmaTan( _
-                    zyuniTansyo9(i), tarTimeNo) = i
-                zyuniTansyo8(zyuniTansyo9(i)) = -100
+                    rankUmaNo(i), tarTimeNo) = i
+                umaRitu(rankUmaNo(i)) = -100
             Else
-                zyuniTansyo9(i) = 0
+                rankUmaNo(i) = 0
             End If
         Next i
 
 
-        zyuniTansyo1 = R_tousuu(tarZyoNo, tarRno)
-        For i = 1 To zyuniTansyo1
+        tousuu = R_tousuu(tarZyoNo, tarRno)
+        For i = 1 To tousuu
             If oddsTansyo(i, 0) > 0 Then
-                zyuniTansyo7(i - 1) = rituSanrenHuku(i, tarTimeNo)
-                zyuniTansyo8(i) = rituSanrenHuku(i, tarTimeNo)
+                sortedRitu(i - 1) = rituSanrenHuku(i, tarTimeNo)
+                umaRitu(i) = rituSanrenHuku(i, tarTimeNo)
             Else
-                zyuniTansyo7(i - 1) = -100
-                zyuniTansyo8(i) = -100
+                sortedRitu(i - 1) = -100
+                umaRitu(i) = -100
             End If
         Next i
 
-        Array.Sort(zyuniTansyo7)
+        Array.Sort(sortedRitu)
 
         For i = 1 To R_tousuu(tarZyoNo, tarRno)
-            If zyuniTansyo7(R_tousuu(tarZyoNo, tarRno) - i) > -100 Then
-                zyuniTansyo9(i) = Array.IndexOf(zyuniTansyo8, zyuniTansyo7(R_tousuu(tarZyoNo, tarRno) - i), 1)
+            If sortedRitu(R_tousuu(tarZyoNo, tarRno) - i) > -100 Then
+                rankUmaNo(i) = Array.IndexOf(umaRitu, sortedRitu(R_tousuu(tarZyoNo, tarRno) - i), 1)
                 zyuniSanrenHuku( _
-                    zyuniTansyo9(i), tarTimeNo) = i
-                zyuniTansyo8(zyuniTansyo9(i)) = -100
+                    rankUmaNo(i), tarTimeNo) = i
+                umaRitu(rankUmaNo(i)) = -100
             Else
-                zyuniTansyo9(i) = 0
+                rankUmaNo(i) = 0
             End If
         Next i
 
 
-        zyuniTansyo1 = R_tousuu(tarZyoNo, tarRno)
-        For i = 1 To zyuniTansyo1
+        tousuu = R_tousuu(tarZyoNo, tarRno)
+        For i = 1 To tousuu
             If oddsTansyo(i, 0) > 0 Then
-                zyuniTansyo7(i - 1) = rituSanrenTan(i, tarTimeNo)
-                zyuniTansyo8(i) = rituSanrenTan(i, tarTimeNo)
+                sortedRitu(i - 1) = rituSanrenTan(i, tarTimeNo)
+                umaRitu(i) = rituSanrenTan(i, tarTimeNo)
             Else
-                zyuniTansyo7(i - 1) = -100
-                zyuniTansyo8(i) = -100
+                sortedRitu(i - 1) = -100
+                umaRitu(i) = -100
             End If
         Next i
 
-        Array.Sort(zyuniTansyo7)
+        Array.Sort(sortedRitu)
 
         For i = 1 To R_tousuu(tarZyoNo, tarRno)
-            If zyuniTansyo7(R_tousuu(tarZyoNo, tarRno) - i) > -100 Then
-                zyuniTansyo9(i) = Array.IndexOf(zyuniTansyo8, zyuniTansyo7(R_tousuu(tarZyoNo, tarRno) - i), 1)
+            If sortedRitu(R_tousuu(tarZyoNo, tarRno) - i) > -100 Then
+                rankUmaNo(i) = Array.IndexOf(umaRitu, sortedRitu(R_tousuu(tarZyoNo, tarRno) - i), 1)
                 zyuniSanrenTan( _
-                    zyuniTansyo9(i), tarTimeNo) = i
-                zyuniTansyo8(zyuniTansyo9(i)) = -100
+                    rankUmaNo(i), tarTimeNo) = i
+                umaRitu(rankUmaNo(i)) = -100
             Else
-                zyuniTansyo9(i) = 0
+                rankUmaNo(i) = 0
             End If
         Next i
 
@@ -670,20 +667,18 @@ Err_Sub:
     Private Sub pCalHensaChi(ByVal tarZyoNo As Integer, ByVal tarRno As Integer, ByVal tarTimeNo As Integer)
         If booKanri = False Then On Error GoTo Err_Sub
 
-        Dim zyuniTansyo1 As Integer
-        Dim zyuniTansyo2 As Integer
-        Dim zyuniTansyo3 As Integer
-        Dim zyuniTansyo4() As Single
-        Dim zyuniTansyo5 As Integer
-        Dim zyuniTansyo6 As Single
-        Dim zyuniTansyo7() As Single
-        Dim zyuniTansyo8() As Single
-        Dim zyuniTansyo9() As Single
+        Dim sikibetu As Integer
+        Dim tarNo As Integer
+        Dim umaHensa() As Single
+        Dim umaCount As Integer
+        Dim meanOrSd As Single
+        Dim diffMean() As Single
+        Dim diffSq() As Single
+        Dim umaRitu() As Single
 
-        zyuniTansyo1 = 0
         '------------------
-        ReDim zyuniTansyo9(R_tousuu(tarZyoNo, tarRno))
-        ReDim zyuniTansyo4(R_tousuu(tarZyoNo, tarRno))
+        ReDim umaRitu(R_tousuu(tarZyoNo, tarRno))
+        ReDim umaHensa(R_tousuu(tarZyoNo, tarRno))
         '---------------------
         For i = 0 To 18
             ' Scores are cleared for every time slot, so only tarTimeNo keeps scores in memory
@@ -701,115 +696,115 @@ Err_Sub:
 
         ' Bet type order: 1 win, 2 unordered pair, 3 ordered pair, 4 unordered trio, 5 ordered
         ' trio, 6 place, 7 wide. The Select below must use the same numbering.
-        For zyuniTansyo2 = 1 To 7
-            Select Case zyuniTansyo2
+        For sikibetu = 1 To 7
+            Select Case sikibetu
                 Case 1
-                    For zyuniTansyo3 = 1 To R_tousuu(tarZyoNo, tarRno)
-                        zyuniTansyo9(zyuniTansyo3) = rituTansyo(zyuniTansyo3, tarTimeNo)
-                    Next zyuniTansyo3
+                    For tarNo = 1 To R_tousuu(tarZyoNo, tarRno)
+                        umaRitu(tarNo) = rituTansyo(tarNo, tarTimeNo)
+                    Next tarNo
                 Case 2
-                    For zyuniTansyo3 = 1 To R_tousuu(tarZyoNo, tarRno)
-                        zyuniTansyo9(zyuniTansyo3) = rituUmaHuku(zyuniTansyo3, tarTimeNo)
-                    Next zyuniTansyo3
+                    For tarNo = 1 To R_tousuu(tarZyoNo, tarRno)
+                        umaRitu(tarNo) = rituUmaHuku(tarNo, tarTimeNo)
+                    Next tarNo
                 Case 3
-                    For zyuniTansyo3 = 1 To R_tousuu(tarZyoNo, tarRno)
-                        zyuniTansyo9(zyuniTansyo3) = rituUmaTan(zyuniTansyo3, tarTimeNo)
-                    Next zyuniTansyo3
+                    For tarNo = 1 To R_tousuu(tarZyoNo, tarRno)
+                        umaRitu(tarNo) = rituUmaTan(tarNo, tarTimeNo)
+                    Next tarNo
                 Case 4
-                    For zyuniTansyo3 = 1 To R_tousuu(tarZyoNo, tarRno)
-                        zyuniTansyo9(zyuniTansyo3) = rituSanrenHuku(zyuniTansyo3, tarTimeNo)
-                    Next zyuniTansyo3
+                    For tarNo = 1 To R_tousuu(tarZyoNo, tarRno)
+                        umaRitu(tarNo) = rituSanrenHuku(tarNo, tarTimeNo)
+                    Next tarNo
                 Case 5
-                    For zyuniTansyo3 = 1 To R_tousuu(tarZyoNo, tarRno)
-                        zyuniTansyo9(zyuniTansyo3) = rituSanrenTan(zyuniTansyo3, tarTimeNo)
-                    Next zyuniTansyo3
+                    For tarNo = 1 To R_tousuu(tarZyoNo, tarRno)
+                        umaRitu(tarNo) = rituSanrenTan(tarNo, tarTimeNo)
+                    Next tarNo
                 Case 6
-                    For zyuniTansyo3 = 1 To R_tousuu(tarZyoNo, tarRno)
-                        zyuniTansyo9(zyuniTansyo3) = rituHukusyo(zyuniTansyo3, tarTimeNo)
-                    Next zyuniTansyo3
+                    For tarNo = 1 To R_tousuu(tarZyoNo, tarRno)
+                        umaRitu(tarNo) = rituHukusyo(tarNo, tarTimeNo)
+                    Next tarNo
                 Case 7
-                    For zyuniTansyo3 = 1 To R_tousuu(tarZyoNo, tarRno)
-                        zyuniTansyo9(zyuniTansyo3) = rituWide(zyuniTansyo3, tarTimeNo)
-                    Next zyuniTansyo3
+                    For tarNo = 1 To R_tousuu(tarZyoNo, tarRno)
+                        umaRitu(tarNo) = rituWide(tarNo, tarTimeNo)
+                    Next tarNo
             End Select
 
-            zyuniTansyo5 = 0
-            zyuniTansyo6 = 0
+            umaCount = 0
+            meanOrSd = 0
 
-            For zyuniTansyo3 = 1 To R_tousuu(tarZyoNo, tarRno)
-                If zyuniTansyo9(zyuniTansyo3) <> 0 Then
-                    zyuniTansyo5 = zyuniTansyo5 + 1
-                    zyuniTansyo6 = zyuniTansyo6 + zyuniTansyo9(zyuniTansyo3)
+            For tarNo = 1 To R_tousuu(tarZyoNo, tarRno)
+                If umaRitu(tarNo) <> 0 Then
+                    umaCount = umaCount + 1
+                    meanOrSd = meanOrSd + umaRitu(tarNo)
                 End If
-            Next zyuniTansyo3
+            Next tarNo
             ' If no horse has a nonzero ratio for this bet type, it gets no scores and the loop
             ' goes on to the next bet type.
-            If zyuniTansyo5 = 0 Then Continue For
+            If umaCount = 0 Then Continue For
 
             ' Mean and standard deviation use only nonzero ratios and divide by the count, so this
             ' is a population deviation. For example, ratios 0.5, 0.3 and 0.2 give mean 0.3333 and
             ' deviation 0.1247. The scores are then 63.4, 47.3 and 39.3.
-            zyuniTansyo6 = CSng(zyuniTansyo6 / zyuniTansyo5)
+            meanOrSd = CSng(meanOrSd / umaCount)
 
-            ReDim zyuniTansyo7(R_tousuu(tarZyoNo, tarRno))
-            For zyuniTansyo3 = 1 To R_tousuu(tarZyoNo, tarRno)
-                If zyuniTansyo9(zyuniTansyo3) <> 0 Then
-                    zyuniTansyo7(zyuniTansyo3) = _
-                        zyuniTansyo9(zyuniTansyo3) - zyuniTansyo6
+            ReDim diffMean(R_tousuu(tarZyoNo, tarRno))
+            For tarNo = 1 To R_tousuu(tarZyoNo, tarRno)
+                If umaRitu(tarNo) <> 0 Then
+                    diffMean(tarNo) = _
+                        umaRitu(tarNo) - meanOrSd
                 End If
             Next
 
-            ReDim zyuniTansyo8(R_tousuu(tarZyoNo, tarRno))
-            For zyuniTansyo3 = 1 To R_tousuu(tarZyoNo, tarRno)
-                If zyuniTansyo9(zyuniTansyo3) <> 0 Then
-                    zyuniTansyo8(zyuniTansyo3) = _
-                        Math.Pow(zyuniTansyo7(zyuniTansyo3), 2)
+            ReDim diffSq(R_tousuu(tarZyoNo, tarRno))
+            For tarNo = 1 To R_tousuu(tarZyoNo, tarRno)
+                If umaRitu(tarNo) <> 0 Then
+                    diffSq(tarNo) = _
+                        Math.Pow(diffMean(tarNo), 2)
                 End If
             Next
 
-            zyuniTansyo5 = 0
-            zyuniTansyo6 = 0
-            For zyuniTansyo3 = 1 To R_tousuu(tarZyoNo, tarRno)
-                If zyuniTansyo9(zyuniTansyo3) <> 0 Then
-                    zyuniTansyo5 = zyuniTansyo5 + 1
-                    zyuniTansyo6 = zyuniTansyo6 + zyuniTansyo8(zyuniTansyo3)
+            umaCount = 0
+            meanOrSd = 0
+            For tarNo = 1 To R_tousuu(tarZyoNo, tarRno)
+                If umaRitu(tarNo) <> 0 Then
+                    umaCount = umaCount + 1
+                    meanOrSd = meanOrSd + diffSq(tarNo)
                 End If
-            Next zyuniTansyo3
-            zyuniTansyo6 = CSng(zyuniTansyo6 / zyuniTansyo5)
-            zyuniTansyo6 = CSng(Math.Sqrt(zyuniTansyo6))
+            Next tarNo
+            meanOrSd = CSng(meanOrSd / umaCount)
+            meanOrSd = CSng(Math.Sqrt(meanOrSd))
 
-            For zyuniTansyo3 = 1 To R_tousuu(tarZyoNo, tarRno)
+            For tarNo = 1 To R_tousuu(tarZyoNo, tarRno)
                 '偏差値=(X-平均) * 10 / 標準偏差 + 50
-                If zyuniTansyo9(zyuniTansyo3) <> 0 Then
+                If umaRitu(tarNo) <> 0 Then
                     ' If every counted ratio is equal the deviation is 0, and Single division
                     ' yields NaN rather than raising an error.
-                    zyuniTansyo4(zyuniTansyo3) = _
-                        CSng(zyuniTansyo7(zyuniTansyo3) * 10 / zyuniTansyo6 + 50)
+                    umaHensa(tarNo) = _
+                        CSng(diffMean(tarNo) * 10 / meanOrSd + 50)
                 Else
-                    zyuniTansyo4(zyuniTansyo3) = 0
+                    umaHensa(tarNo) = 0
                 End If
 
-                Select Case zyuniTansyo2
+                Select Case sikibetu
                     Case 1
                         hensaTansyo( _
-                            zyuniTansyo3, tarTimeNo) = zyuniTansyo4(zyuniTansyo3)
+                            tarNo, tarTimeNo) = umaHensa(tarNo)
                     Case 2
-                        hensaUmaHuku(zyuniTansyo3, tarTimeNo) = zyuniTansyo4(zyuniTansyo3)
+                        hensaUmaHuku(tarNo, tarTimeNo) = umaHensa(tarNo)
                     Case 3
-                        hensaUmaTan(zyuniTansyo3, tarTimeNo) = zyuniTansyo4(zyuniTansyo3)
+                        hensaUmaTan(tarNo, tarTimeNo) = umaHensa(tarNo)
                     Case 4
-                        hensaSanrenHuku(zyuniTansyo3, tarTimeNo) = zyuniTansyo4(zyuniTansyo3)
+                        hensaSanrenHuku(tarNo, tarTimeNo) = umaHensa(tarNo)
                     Case 5
-                        hensaSanrenTan(zyuniTansyo3, tarTimeNo) = zyuniTansyo4(zyuniTansyo3)
+                        hensaSanrenTan(tarNo, tarTimeNo) = umaHensa(tarNo)
                     Case 6
-                        hensaHukusyo(zyuniTansyo3, tarTimeNo) = zyuniTansyo4(zyuniTansyo3)
+                        hensaHukusyo(tarNo, tarTimeNo) = umaHensa(tarNo)
                     Case 7
-                        hensaWide(zyuniTansyo3, tarTimeNo) = zyuniTansyo4(zyuniTansyo3)
+                        hensaWide(tarNo, tarTimeNo) = umaHensa(tarNo)
                 End Select
 
-            Next zyuniTansyo3
+            Next tarNo
 
-        Next zyuniTansyo2
+        Next sikibetu
 
         Exit Sub
 Err_Sub:
@@ -822,9 +817,9 @@ Err_Sub:
         If booKanri = False Then On Error GoTo Err_Sub
 
         '-----
-        Dim zyuniTansyo3 As Single
+        Dim sumInvOdds As Single
         '-----
-        zyuniTansyo3 = 0
+        sumInvOdds = 0
         ' When no horse has odds the sum stays 0, but no division happens. Both loops use the same
         ' > 0 guard.
         For i = 1 To R_tousuu(tarZyoNo, tarRno)
@@ -832,7 +827,7 @@ Err_Sub:
                 ' Implied share is (1/odds) divided by the sum of (1/odds) over all horses. The
                 ' 1000000 factor cancels out. For example, win odds 2.0, 4.0 and 4.0 give 500000 +
                 ' 250000 + 250000 = 1000000, so the shares are 0.5, 0.25 and 0.25.
-                zyuniTansyo3 = CSng(zyuniTansyo3 + 1000000 / oddsTansyo(i, 0))
+                sumInvOdds = CSng(sumInvOdds + 1000000 / oddsTansyo(i, 0))
             End If
         Next i
 
@@ -842,32 +837,32 @@ Err_Sub:
                 ' having zeroed tarTimeNo first. Running this twice for one slot without that
                 ' reset would double every share.
                 rituTansyo(i, tarTimeNo) = _
-                CSng(rituTansyo(i, tarTimeNo) + 1000000 / oddsTansyo(i, 0) / zyuniTansyo3)
+                CSng(rituTansyo(i, tarTimeNo) + 1000000 / oddsTansyo(i, 0) / sumInvOdds)
             End If
         Next i
         '-----
-        zyuniTansyo3 = 0
+        sumInvOdds = 0
         For i = 1 To R_tousuu(tarZyoNo, tarRno)
             ' Place share uses column 2 of oddsHukusyo only. Column 1 is stored in the database
             ' but not used here.
             If oddsHukusyo(i, 2) > 0 Then
-                zyuniTansyo3 = CSng(zyuniTansyo3 + 1000000 / oddsHukusyo(i, 2))
+                sumInvOdds = CSng(sumInvOdds + 1000000 / oddsHukusyo(i, 2))
             End If
         Next i
 
         For i = 1 To R_tousuu(tarZyoNo, tarRno)
             If oddsHukusyo(i, 2) > 0 Then
                 rituHukusyo(i, tarTimeNo) = _
-                CSng(rituHukusyo(i, tarTimeNo) + 1000000 / oddsHukusyo(i, 2) / zyuniTansyo3)
+                CSng(rituHukusyo(i, tarTimeNo) + 1000000 / oddsHukusyo(i, 2) / sumInvOdds)
             End If
         Next i
 
         '-----
-        zyuniTansyo3 = 0
+        sumInvOdds = 0
         For i = 1 To R_tousuu(tarZyoNo, tarRno)
             For j = 1 To R_tousuu(tarZyoNo, tarRno)
                 If oddsUmaHuku(i, j) > 0 Then
-                    zyuniTansyo3 = CSng(zyuniTansyo3 + 1000000 / oddsUmaHuku(i, j))
+                    sumInvOdds = CSng(sumInvOdds + 1000000 / oddsUmaHuku(i, j))
                 End If
             Next j
         Next i
@@ -881,7 +876,7 @@ Err_Sub:
                                 ' the per-horse shares still add up to 1. For example, pair 1-2 at
                                 ' share 0.4 gives 0.2 to horse 1 and 0.2 to horse 2.
                                 rituUmaHuku(i, tarTimeNo) = CSng(rituUmaHuku(i, tarTimeNo) + _
-                                1000000 / oddsUmaHuku(j, k) / zyuniTansyo3 / 2)
+                                1000000 / oddsUmaHuku(j, k) / sumInvOdds / 2)
                             End If
                         End If
 
@@ -892,11 +887,11 @@ Err_Sub:
 
         '-------
         '-----
-        zyuniTansyo3 = 0
+        sumInvOdds = 0
         For i = 1 To R_tousuu(tarZyoNo, tarRno)
             For j = 1 To R_tousuu(tarZyoNo, tarRno)
                 If oddsWide(i, j, 2) > 0 Then
-                    zyuniTansyo3 = CSng(zyuniTansyo3 + 1000000 / oddsWide(i, j, 2))
+                    sumInvOdds = CSng(sumInvOdds + 1000000 / oddsWide(i, j, 2))
                 End If
             Next j
         Next i
@@ -909,7 +904,7 @@ Err_Sub:
                         If i = j Or i = k Then
                             If oddsWide(j, k, 2) > 0 Then
                                 rituWide(i, tarTimeNo) = CSng( _
-                                rituWide(i, tarTimeNo) + 1000000 / oddsWide(j, k, 2) / zyuniTansyo3 / 2)
+                                rituWide(i, tarTimeNo) + 1000000 / oddsWide(j, k, 2) / sumInvOdds / 2)
                             End If
                         End If
 
@@ -919,11 +914,11 @@ Err_Sub:
         Next i
 
         '-------
-        zyuniTansyo3 = 0
+        sumInvOdds = 0
         For i = 1 To R_tousuu(tarZyoNo, tarRno)
             For j = 1 To R_tousuu(tarZyoNo, tarRno)
                 If oddsUmaTan(i, j) > 0 Then
-                    zyuniTansyo3 = CSng(zyuniTansyo3 + 1000000 / oddsUmaTan(i, j))
+                    sumInvOdds = CSng(sumInvOdds + 1000000 / oddsUmaTan(i, j))
                 End If
             Next j
         Next i
@@ -936,7 +931,7 @@ Err_Sub:
                         If i = j Then
                             If oddsUmaTan(j, k) > 0 Then
                                 rituUmaTan(i, tarTimeNo) = CSng(rituUmaTan(i, tarTimeNo) + _
-                                1000000 / oddsUmaTan(j, k) / zyuniTansyo3)
+                                1000000 / oddsUmaTan(j, k) / sumInvOdds)
                             End If
                         End If
 
@@ -945,12 +940,12 @@ Err_Sub:
             Next j
         Next i
         '-------
-        zyuniTansyo3 = 0
+        sumInvOdds = 0
         For i = 1 To R_tousuu(tarZyoNo, tarRno)
             For j = 1 To R_tousuu(tarZyoNo, tarRno)
                 For k = 1 To R_tousuu(tarZyoNo, tarRno)
                     If oddsSanrenHuku(i, j, k) > 0 Then
-                        zyuniTansyo3 = CSng(zyuniTansyo3 + 1000000 / oddsSanrenHuku(i, j, k))
+                        sumInvOdds = CSng(sumInvOdds + 1000000 / oddsSanrenHuku(i, j, k))
                     End If
                 Next k
             Next j
@@ -966,7 +961,7 @@ Err_Sub:
                             If i = j Or i = k Or i = l Then
                                 If oddsSanrenHuku(j, k, l) > 0 Then
                                     rituSanrenHuku(i, tarTimeNo) = rituSanrenHuku(i, tarTimeNo) + _
-                                    1000000 / oddsSanrenHuku(j, k, l) / zyuniTansyo3 / 3
+                                    1000000 / oddsSanrenHuku(j, k, l) / sumInvOdds / 3
                                 End If
                             End If
 
@@ -976,7 +971,7 @@ Err_Sub:
             Next j
         Next i
         '-------
-        zyuniTansyo3 = 0
+        sumInvOdds = 0
         For i = 1 To R_tousuu(tarZyoNo, tarRno)
             For j = 1 To R_tousuu(tarZyoNo, tarRno)
                 For k = 1 To R_tousuu(tarZyoNo, tarRno)
@@ -984,7 +979,7 @@ Err_Sub:
                         ' Ordered trios use 1000000000 instead of 1000000; the factor still
                         ' cancels in the ratio. The share is credited only to the first-position
                         ' horse.
-                        zyuniTansyo3 = CSng(zyuniTansyo3 + 1000000000 / oddsSanrenTan(i, j, k))
+                        sumInvOdds = CSng(sumInvOdds + 1000000000 / oddsSanrenTan(i, j, k))
                     End If
                 Next k
             Next j
@@ -996,7 +991,7 @@ Err_Sub:
                         If i = j Then
                             If oddsSanrenTan(j, k, l) > 0 Then
                                 rituSanrenTan(i, tarTimeNo) = rituSanrenTan(i, tarTimeNo) + _
-                                1000000000 / oddsSanrenTan(j, k, l) / zyuniTansyo3
+                                1000000000 / oddsSanrenTan(j, k, l) / sumInvOdds
                             End If
                         End If
 
@@ -1014,7 +1009,7 @@ Err_Sub:
     '--------------------------------------------------------------------------
     Private Sub pCalRitu(ByVal tarZyoNo As Integer, ByVal tarRno As Integer, ByVal tarTimeNo As Integer)
 
-        Dim zyuniTansyo3 As Single
+        Dim sumRitu As Single
 
         For i = 0 To 18
             For j = 0 To 1000
@@ -1028,28 +1023,28 @@ Err_Sub:
         Next i
 
         '-----単勝
-        zyuniTansyo3 = 0
+        sumRitu = 0
         For i = 1 To R_tousuu(tarZyoNo, tarRno)
             If oddsTansyo(i, 0) > 0 Then
                 rituTansyo(i, tarTimeNo) = CSng(0.788 / (oddsTansyo(i, 0) - 0.1))
-                zyuniTansyo3 = zyuniTansyo3 + rituTansyo(i, tarTimeNo)
+                sumRitu = sumRitu + rituTansyo(i, tarTimeNo)
             End If
         Next i
         For i = 1 To R_tousuu(tarZyoNo, tarRno)
             rituTansyo(i, tarTimeNo) = CSng(rituTansyo(i, tarTimeNo) - _
-            ((zyuniTansyo3 - 1) * rituTansyo(i, tarTimeNo)))
+            ((sumRitu - 1) * rituTansyo(i, tarTimeNo)))
         Next i
         '-----複勝
-        zyuniTansyo3 = 0
+        sumRitu = 0
         For i = 1 To R_tousuu(tarZyoNo, tarRno)
             If oddsHukusyo(i, 2) > 0 Then
                 rituHukusyo(i, tarTimeNo) = CSng(0.788 / 3 / (oddsHukusyo(i, 2) - 0.592))
-                zyuniTansyo3 = zyuniTansyo3 + rituHukusyo(i, tarTimeNo)
+                sumRitu = sumRitu + rituHukusyo(i, tarTimeNo)
             End If
         Next i
         For i = 1 To R_tousuu(tarZyoNo, tarRno)
             rituHukusyo(i, tarTimeNo) = CSng(rituHukusyo(i, tarTimeNo) - _
-            ((zyuniTansyo3 - 1) * rituHukusyo(i, tarTimeNo)))
+            ((sumRitu - 1) * rituHukusyo(i, tarTimeNo)))
         Next i
         '-----馬複
         For i = 1 To R_tousuu(tarZyoNo, tarRno)
@@ -1071,13 +1066,13 @@ Err_Sub:
 
 
         '-------
-        zyuniTansyo3 = 0
+        sumRitu = 0
         For i = 1 To R_tousuu(tarZyoNo, tarRno)
-            zyuniTansyo3 = zyuniTansyo3 + rituUmaHuku(i, tarTimeNo)
+            sumRitu = sumRitu + rituUmaHuku(i, tarTimeNo)
         Next i
         For i = 1 To R_tousuu(tarZyoNo, tarRno)
             rituUmaHuku(i, tarTimeNo) = CSng(rituUmaHuku(i, tarTimeNo) - _
-            ((zyuniTansyo3 - 1) * rituUmaHuku(i, tarTimeNo)))
+            ((sumRitu - 1) * rituUmaHuku(i, tarTimeNo)))
         Next i
         '------
         For i = 1 To R_tousuu(tarZyoNo, tarRno)
@@ -1097,13 +1092,13 @@ Err_Sub:
         Next i
 
         '-------
-        zyuniTansyo3 = 0
+        sumRitu = 0
         For i = 1 To R_tousuu(tarZyoNo, tarRno)
-            zyuniTansyo3 = zyuniTansyo3 + rituUmaTan(i, tarTimeNo)
+            sumRitu = sumRitu + rituUmaTan(i, tarTimeNo)
         Next i
         For i = 1 To R_tousuu(tarZyoNo, tarRno)
             rituUmaTan(i, tarTimeNo) = CSng(rituUmaTan(i, tarTimeNo) - _
-            ((zyuniTansyo3 - 1) * rituUmaTan(i, tarTimeNo)))
+            ((sumRitu - 1) * rituUmaTan(i, tarTimeNo)))
         Next i
         '-------
         '-------
@@ -1128,13 +1123,13 @@ Err_Sub:
             Next j
         Next i
         '-------
-        zyuniTansyo3 = 0
+        sumRitu = 0
         For i = 1 To R_tousuu(tarZyoNo, tarRno)
-            zyuniTansyo3 = zyuniTansyo3 + rituSanrenHuku(i, tarTimeNo)
+            sumRitu = sumRitu + rituSanrenHuku(i, tarTimeNo)
         Next i
         For i = 1 To R_tousuu(tarZyoNo, tarRno)
             rituSanrenHuku(i, tarTimeNo) = CSng(rituSanrenHuku(i, tarTimeNo) - _
-            ((zyuniTansyo3 - 1) * rituSanrenHuku(i, tarTimeNo)))
+            ((sumRitu - 1) * rituSanrenHuku(i, tarTimeNo)))
         Next i
         '-------
         For i = 1 To R_tousuu(tarZyoNo, tarRno)
@@ -1157,13 +1152,13 @@ Err_Sub:
             Next j
         Next i
         '-------
-        zyuniTansyo3 = 0
+        sumRitu = 0
         For i = 1 To R_tousuu(tarZyoNo, tarRno)
-            zyuniTansyo3 = zyuniTansyo3 + rituSanrenTan(i, tarTimeNo)
+            sumRitu = sumRitu + rituSanrenTan(i, tarTimeNo)
         Next i
         For i = 1 To R_tousuu(tarZyoNo, tarRno)
             rituSanrenTan(i, tarTimeNo) = CSng(rituSanrenTan(i, tarTimeNo) - _
-            ((zyuniTansyo3 - 1) * rituSanrenTan(i, tarTimeNo)))
+            ((sumRitu - 1) * rituSanrenTan(i, tarTimeNo)))
         Next i
 
     End Sub
@@ -1216,7 +1211,7 @@ Err_Sub:
         '---------------------
         Syori_pos01 = InStr((Syori_pos02 + 1), strHtml, "<table") 'open
         '---------------------
-        For zyuniTansyo2 = 0 To 5800
+        For tableNo = 0 To 5800
             ' The outer count of 5800 only caps the number of tables scanned; each table is read
             ' for at most 25 rows.
             Syori_pos02 = InStr((Syori_pos01 + 1), strHtml, "<table")
@@ -1226,7 +1221,7 @@ Err_Sub:
             ' The first row of each table is skipped. Each pass of the inner loop then moves to
             ' the next row and reads its combination and odds.
             Syori_pos02 = InStr((Syori_pos02 + 1), strHtml, "<tr")
-            For zyuniTansyo3 = 1 To 25
+            For rowNo = 1 To 25
                 Syori_pos02 = InStr((Syori_pos02 + 1), strHtml, "<tr")
                 If Syori_pos02 = 0 Then Exit For
                 '-------------
@@ -1270,8 +1265,8 @@ Err_Sub:
                 ' The next table search starts after this row's end tag. The outer loop stops once
                 ' no further table is found.
                 Syori_pos01 = InStr((Syori_pos03 + 1), strHtml, "</tr")
-            Next zyuniTansyo3
-        Next zyuniTansyo2
+            Next rowNo
+        Next tableNo
 
 
         Exit Sub
@@ -1325,11 +1320,11 @@ Err_Sub:
         '-----------
         Syori_pos01 = InStr((Syori_pos02 + 1), strHtml, "<table") 'open
         '-----------
-        For zyuniTansyo2 = 0 To 5800
+        For tableNo = 0 To 5800
             Syori_pos02 = InStr((Syori_pos01 + 1), strHtml, "<table")
             If Syori_pos02 = 0 Or Syori_pos01 > Syori_pos02 Then Exit Sub
             Syori_pos02 = InStr((Syori_pos02 + 1), strHtml, "<tr")
-            For zyuniTansyo3 = 1 To 25
+            For rowNo = 1 To 25
                 Syori_pos02 = InStr((Syori_pos02 + 1), strHtml, "<tr")
                 If Syori_pos02 = 0 Then Exit For
 
@@ -1368,8 +1363,8 @@ Err_Sub:
                 End If
 
                 Syori_pos01 = InStr((Syori_pos03 + 1), strHtml, "</tr")
-            Next zyuniTansyo3
-        Next zyuniTansyo2
+            Next rowNo
+        Next tableNo
 
 
         Exit Sub
@@ -1423,12 +1418,12 @@ Err_Sub:
         '-----------
         Syori_pos01 = InStr((Syori_pos02 + 1), strHtml, "<table") 'open
         '-----------
-        For zyuniTansyo2 = 0 To 5800
+        For tableNo = 0 To 5800
             Syori_pos02 = InStr((Syori_pos01 + 1), strHtml, "<table")
             If Syori_pos02 = 0 Or Syori_pos01 > Syori_pos02 Then Exit Sub
 
             Syori_pos02 = InStr((Syori_pos02 + 1), strHtml, "<tr")
-            For zyuniTansyo3 = 1 To 25
+            For rowNo = 1 To 25
                 Syori_pos02 = InStr((Syori_pos02 + 1), strHtml, "<tr")
                 If Syori_pos02 = 0 Then Exit For
 
@@ -1463,8 +1458,8 @@ Err_Sub:
                 End If
 
                 Syori_pos01 = InStr((Syori_pos03 + 1), strHtml, "</tr")
-            Next zyuniTansyo3
-        Next zyuniTansyo2
+            Next rowNo
+        Next tableNo
 
 
         Exit Sub
@@ -1517,12 +1512,12 @@ Err_Sub:
         '-----------
         Syori_pos01 = InStr((Syori_pos02 + 1), strHtml, "<table") 'open
         '-----------
-        For zyuniTansyo2 = 0 To 5800
+        For tableNo = 0 To 5800
             Syori_pos02 = InStr((Syori_pos01 + 1), strHtml, "<table")
             If Syori_pos02 = 0 Or Syori_pos01 > Syori_pos02 Then Exit Sub
 
             Syori_pos02 = InStr((Syori_pos02 + 1), strHtml, "<tr")
-            For zyuniTansyo3 = 1 To 25
+            For rowNo = 1 To 25
                 Syori_pos02 = InStr((Syori_pos02 + 1), strHtml, "<tr")
                 If Syori_pos02 = 0 Then Exit For
                 '-------------
@@ -1554,8 +1549,8 @@ Err_Sub:
 
 
                 Syori_pos01 = InStr((Syori_pos03 + 1), strHtml, "</tr")
-            Next zyuniTansyo3
-        Next zyuniTansyo2
+            Next rowNo
+        Next tableNo
 
         Exit Sub
 Err_Sub:
@@ -1607,12 +1602,12 @@ Err_Sub:
         '-----------
         Syori_pos01 = InStr((Syori_pos02 + 1), strHtml, "<table") 'open
         '-----------
-        For zyuniTansyo2 = 0 To 5800
+        For tableNo = 0 To 5800
             Syori_pos02 = InStr((Syori_pos01 + 1), strHtml, "<table")
             If Syori_pos02 = 0 Or Syori_pos01 > Syori_pos02 Then Exit Sub
             '-----------
             Syori_pos02 = InStr((Syori_pos02 + 1), strHtml, "<tr")
-            For zyuniTansyo3 = 1 To 25
+            For rowNo = 1 To 25
                 Syori_pos02 = InStr((Syori_pos02 + 1), strHtml, "<tr")
                 If Syori_pos02 = 0 Then Exit For
                 '-------------
@@ -1643,8 +1638,8 @@ Err_Sub:
 
 
                 Syori_pos01 = InStr((Syori_pos03 + 1), strHtml, "</tr")
-            Next zyuniTansyo3
-        Next zyuniTansyo2
+            Next rowNo
+        Next tableNo
 
         Exit Sub
 Err_Sub:
@@ -1661,7 +1656,7 @@ Err_Sub:
         Dim Syori_pos02 As Integer
         Dim Syori_pos03 As Integer
         Dim Syori_pos04 As Integer
-        Dim zyuniTansyo3 As Integer
+        Dim tarNo As Integer
 
         Dim Syoris1 As String
         Syoris1 = "https://www2.keiba.go.jp/KeibaWeb/TodayRaceInfo/OddsTanFuku?k_raceDate="
@@ -1695,7 +1690,7 @@ Err_Sub:
 
         Syori_pos02 = InStr((Syori_pos02 + 1), strHtml, "<tbody") 'open
         '-----------
-        For zyuniTansyo3 = 1 To 18
+        For tarNo = 1 To 18
             ' Row order is taken as horse number: the nth data row of the body is stored as horse
             ' n, for at most 18 rows. Parsing ends at the first missing row.
             Syori_pos02 = InStr((Syori_pos02 + 1), strHtml, "<tr")
@@ -1712,7 +1707,7 @@ Err_Sub:
             Syoris1 = Mid(strHtml, (Syori_pos02 + 1), ((Syori_pos03 - Syori_pos02) - 1))
 
             If Mid(Syoris1, 1, 2) <> "&n" Then
-                oddsTansyo(zyuniTansyo3, 0) = CSng(Syoris1)
+                oddsTansyo(tarNo, 0) = CSng(Syoris1)
             End If
 
             '-------------
@@ -1723,7 +1718,7 @@ Err_Sub:
             Syoris1 = Mid(strHtml, (Syori_pos02 + 1), ((Syori_pos03 - Syori_pos02) - 2))
 
             If Mid(Syoris1, 1, 2) <> "&n" Then
-                oddsHukusyo(zyuniTansyo3, 1) = CSng(Syoris1)
+                oddsHukusyo(tarNo, 1) = CSng(Syoris1)
             End If
 
             Syori_pos02 = InStr((Syori_pos02 + 1), strHtml, "<td")
@@ -1732,11 +1727,11 @@ Err_Sub:
             Syoris1 = Mid(strHtml, (Syori_pos02 + 1), ((Syori_pos03 - Syori_pos02) - 1))
 
             If Mid(Syoris1, 1, 2) <> "&n" Then
-                oddsHukusyo(zyuniTansyo3, 2) = CSng(Syoris1)
+                oddsHukusyo(tarNo, 2) = CSng(Syoris1)
             End If
 
             Syori_pos02 = InStr((Syori_pos03 + 1), strHtml, "</tr")
-        Next zyuniTansyo3
+        Next tarNo
         '-----------
         Exit Sub
 ' After a conversion error this page stops parsing with the values read so far, and booHantei is
