@@ -12,11 +12,11 @@ Friend Module Mod_07_ChangeRtime
 
     Private Sub pChangeRtime(tarZyoNo As Integer)
         Dim strURL As String
-        Dim Zenba1 As Integer
-        Dim Zenba2 As Integer
-        Dim Zenba3 As Integer
-        Dim ch1 As String
-        Dim ch2 As Integer
+        Dim cellPos As Integer
+        Dim curPos As Integer
+        Dim endPos As Integer
+        Dim cellText As String
+        Dim textEnd As Integer
 
         R_date = Now
 
@@ -37,46 +37,46 @@ Friend Module Mod_07_ChangeRtime
         strHtml = Replace(strHtml, Chr(13), "")
         strHtml = Replace(strHtml, vbCrLf, "")
 
-        Zenba1 = 0
-        Zenba2 = 0
-        Zenba3 = 0
-        ch2 = 0
+        cellPos = 0
+        curPos = 0
+        endPos = 0
+        textEnd = 0
         Dim Rnum As Integer = 0
         ' Skip the table start and its header row.
-        Zenba2 = InStr(Zenba2 + 1, strHtml, "<table>")
-        Zenba2 = InStr(Zenba2 + 1, strHtml, "<tr")
+        curPos = InStr(curPos + 1, strHtml, "<table>")
+        curPos = InStr(curPos + 1, strHtml, "<tr")
         For ix1 = 1 To 12
-            Zenba2 = InStr(Zenba2 + 1, strHtml, "<tr")
-            Zenba1 = InStr(Zenba2 + 1, strHtml, "<td")
-            Zenba2 = InStr(Zenba1 + 1, strHtml, ix1 & "R")
+            curPos = InStr(curPos + 1, strHtml, "<tr")
+            cellPos = InStr(curPos + 1, strHtml, "<td")
+            curPos = InStr(cellPos + 1, strHtml, ix1 & "R")
             ' A missing "nR" label, or one more than 20 characters past the row's first cell, ends
             ' the list; Rnum keeps the races read.
-            If Zenba1 + 20 < Zenba2 Or Zenba2 = 0 Then
+            If cellPos + 20 < curPos Or curPos = 0 Then
                 Rnum = ix1 - 1
                 Exit For
             End If
             '時刻
-            Zenba2 = InStr(Zenba2 + 1, strHtml, "<td")
-            Zenba3 = InStr(Zenba2 + 5, strHtml, "</td")
-            ch1 = Mid(strHtml, Zenba2 + 4, Zenba3 - Zenba2 - 4)
+            curPos = InStr(curPos + 1, strHtml, "<td")
+            endPos = InStr(curPos + 5, strHtml, "</td")
+            cellText = Mid(strHtml, curPos + 4, endPos - curPos - 4)
             ' Longer text means the time sits inside a tag; keep only the text between its first >
             ' and the next <.
-            If Len(ch1) > 7 Then
-                Zenba1 = InStr(1, ch1, ">")
-                ch2 = InStr(Zenba1 + 1, ch1, "<")
-                ch1 = Mid(ch1, Zenba1 + 1, ch2 - Zenba1 - 1)
+            If Len(cellText) > 7 Then
+                cellPos = InStr(1, cellText, ">")
+                textEnd = InStr(cellPos + 1, cellText, "<")
+                cellText = Mid(cellText, cellPos + 1, textEnd - cellPos - 1)
             End If
-            R_stime(tarZyoNo, ix1) = ch1
+            R_stime(tarZyoNo, ix1) = cellText
             '出走予定頭数　項目飛ばし
             For ix2 = 1 To 6
-                Zenba2 = InStr(Zenba2 + 1, strHtml, "<td")
+                curPos = InStr(curPos + 1, strHtml, "<td")
             Next
-            Zenba2 = InStr(Zenba2 + 1, strHtml, "<td")
-            Zenba2 = InStr(Zenba2 + 1, strHtml, ">")
-            Zenba3 = InStr(Zenba2 + 1, strHtml, "</td")
-            ch1 = Mid(strHtml, Zenba2 + 1, Zenba3 - Zenba2 - 1)
+            curPos = InStr(curPos + 1, strHtml, "<td")
+            curPos = InStr(curPos + 1, strHtml, ">")
+            endPos = InStr(curPos + 1, strHtml, "</td")
+            cellText = Mid(strHtml, curPos + 1, endPos - curPos - 1)
             ' CInt throws if that cell is not a number.
-            R_tousuu(tarZyoNo, ix1) = CInt(ch1)
+            R_tousuu(tarZyoNo, ix1) = CInt(cellText)
 
             Rnum = ix1
         Next
