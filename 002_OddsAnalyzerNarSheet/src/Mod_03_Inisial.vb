@@ -16,7 +16,6 @@ Module Mod_03_Inisial
         If booKanri = False Then On Error GoTo ErrHandlerS
 
         ADO_dbOpen(1, OddsIniDbName, "DB_PASSWORD")
-        Dim iniZyo As String = R_zyo(0) & Format(R_date, "yyMMdd")
 
         strSQL = "SELECT * FROM T_ini"
         dbRs01.Open(strSQL, dbCon01, 1, 3)
@@ -235,7 +234,6 @@ ErrHandlerS:
         dbRs01.Open(strSQL, dbCon01, 1, 3)
         '      戻り値：1（adOpenKeyset），3（adLockOptimistic）
 
-        Dim I As Integer = 0
         Dim zyoOld As String = ""
         Dim nagName As String = ""
         Do While Not dbRs01.EOF = True
@@ -244,7 +242,6 @@ ErrHandlerS:
             ' no ORDER BY.
             If zyoOld <> Mid(dbRs01.Fields("R_code").Value, 1, 2) Then
                 zyoOld = Mid(dbRs01.Fields("R_code").Value, 1, 2)
-                I = I + 1
                 nagName = Mid(dbRs01.Fields("R_code").Value, 1, 2)
                 frm01Main.ComboBox2.Items.Add(F_nagoyaName(nagName))
             End If

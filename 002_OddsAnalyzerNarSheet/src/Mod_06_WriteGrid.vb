@@ -42,7 +42,6 @@ Module Mod_06_WriteGrid
         '-----------------------------------------------------------'グリッドビュー使用
         Dim grpStepTanHi As Integer = 25        '枠番・馬番
         Dim grpStepHiQ1 As Integer = 45         'オッズ・指数値
-        Dim grpStepUma As Integer = 30          '馬名
         '
         '-----------------------------------------------------------
         'グリッドビューの設定
@@ -633,7 +632,6 @@ Module Mod_06_WriteGrid
             '   色付け
             '-----------------------------------------------------------
 
-            Dim hensaHiTokuhyou As Single
             Dim hensaHi() As Single
             ' Slot 0 is unused; thresholds 1..4 are copied from the globals for the current mode.
             ReDim hensaHi(4)     '順番に5,10,0,10,5
@@ -662,7 +660,6 @@ Module Mod_06_WriteGrid
                         ' Blank cells and "-" cells are set to white and black and are never
                         ' parsed as numbers.
                         If .Item(i, j).Value <> "" And .Item(i, j).Value <> "-" Then
-                            hensaHiTokuhyou = .Item(i, j).Value
                             ' The cell holds the formatted text, so the value compared is the
                             ' rounded figure shown, e.g. "12.3".
                             Select Case CSng(.Item(i, j).Value)

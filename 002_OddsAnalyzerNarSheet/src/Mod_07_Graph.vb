@@ -12,7 +12,6 @@ Module Mod_07_Graph
         Dim i As Integer
         Dim j As Integer
         Dim k As Integer
-        Dim startTimeNo As Integer
         Dim endTimeNo As Integer
 
         Dim bottomY As Single
@@ -174,12 +173,6 @@ Module Mod_07_Graph
         ''-------------------------------------------------------------------------
         ''データ整理
         ''-------------------------------------------------------------------------
-        For j = 0 To 1000
-            If graphData(0, j) > 0 Then
-                startTimeNo = j
-                Exit For
-            End If
-        Next
 
         ' A scalTime of 0 means unset and becomes 180 slots shown across the width.
         If (scalTime = 0) Then scalTime = 180

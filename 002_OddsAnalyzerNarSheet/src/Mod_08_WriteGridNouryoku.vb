@@ -129,11 +129,9 @@ Module Mod_08_WriteGridNouryoku
         '列幅の変数
         Dim widthTore As Integer            '取消欄の幅
         Dim widthSabun As Integer
-        Dim widthNouryoku As Integer
 
         widthTore = 25                      '幅は仮
         widthSabun = 45                       '幅は仮
-        widthNouryoku = 30                      '幅は仮
 
         Dim tmpHensa As Single      '偏差
         Dim tmpCol As Integer       '書く列
@@ -418,7 +416,6 @@ Module Mod_08_WriteGridNouryoku
                     If frm01Main.DataGridView3.Item(sabunCol, tmpRow).Value <> "" And frm01Main.DataGridView3.Item(sabunCol, tmpRow).Value <> "-" Then
                         ' The cell holds a "#0.0" string. It is converted back to Single with the
                         ' current culture before the band comparison.
-                        Dim tmpRituSabun As Single = frm01Main.DataGridView3.Item(sabunCol, tmpRow).Value     '基礎能力
                         Dim tmpNouryokuVal As Single = frm01Main.DataGridView3.Item(sabunCol, tmpRow).Value     '基礎能力
 
                         '基礎能力

@@ -12,24 +12,14 @@ Module Mod_09_GraphZenba
         Dim i As Integer
         Dim j As Integer
         Dim y As Integer
-        Dim k As Integer
         Dim m(,) As Single
-        Dim z As Single
-        Dim w As Single
-        Dim x As Single
 
         Dim n As Integer
         Dim s As String
-        Dim t As String
 
         Dim 原点タテ As Single
         Dim 原点ヨコ As Integer
         Dim スケールタテ As Single
-        Dim スケールヨコ As Single
-        Dim 固定する最小ヨコ As Integer
-
-        Dim lngX1 As Long
-        Dim lngY1 As Long
         Dim lngX2 As Double
         Dim lngY2 As Integer
         Dim curX As Single
@@ -37,7 +27,6 @@ Module Mod_09_GraphZenba
         Dim preX As Single
         Dim preY As Single
         Dim DotSize As Single
-        Dim mozi() As String
         Dim objBitmap As Bitmap
         Dim objGrp As Graphics
         Dim objPen As Pen

@@ -151,7 +151,6 @@ Err_Renamed:
 
         'DB Open>>
         ADO_dbOpen(1, OddsIniDbName, "DB_PASSWORD")
-        Dim SheetName As String = R_zyo(0) + Format(R_date, "yyMMdd")
         'DB set
         strSQL = "SELECT * FROM T_ini"
         ' A keyset cursor gives a real RecordCount. T_ini is treated as one row: create it when

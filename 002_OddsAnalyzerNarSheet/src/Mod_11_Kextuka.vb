@@ -366,7 +366,6 @@ Err_Handler:
         Dim FINISHED As Boolean
         Dim strURL As String
         Dim i As Integer
-        Dim j As Integer
         Dim iFrom As Integer
         Dim iEnd As Integer
         Dim iTableEnd As Integer

@@ -1170,8 +1170,6 @@ Err_Sub:
         Dim Syori_pos01 As Integer
         Dim Syori_pos02 As Integer
         Dim Syori_pos03 As Integer
-        Dim Syori_pos04 As Integer
-        Dim Syori_pos05 As Integer
 
         Dim Syoris1 As String
         Syoris1 = "https://www2.keiba.go.jp/KeibaWeb/TodayRaceInfo/OddsWide?k_raceDate="
@@ -1199,8 +1197,6 @@ Err_Sub:
         Syori_pos01 = 0
         Syori_pos02 = 0
         Syori_pos03 = 0
-        Syori_pos04 = 0
-        Syori_pos05 = 0
         '--------------------
         If InStr((Syori_pos02 + 1), strHtml, "ご指定のオッズの情報がありません") > 0 Then
             ' When the page shows its no-odds notice, the odds for this bet type stay at 0 and the
@@ -1283,8 +1279,6 @@ Err_Sub:
         Dim Syori_pos01 As Integer
         Dim Syori_pos02 As Integer
         Dim Syori_pos03 As Integer
-        Dim Syori_pos04 As Integer
-        Dim Syori_pos05 As Integer
 
         Dim Syoris1 As String
         Syoris1 = "https://www2.keiba.go.jp/KeibaWeb/TodayRaceInfo/Odds3LenTan?k_raceDate="
@@ -1309,8 +1303,6 @@ Err_Sub:
         Syori_pos01 = 0
         Syori_pos02 = 0
         Syori_pos03 = 0
-        Syori_pos04 = 0
-        Syori_pos05 = 0
         '--------------------
         If InStr((Syori_pos02 + 1), strHtml, "ご指定のオッズの情報がありません") > 0 Then
             booHantei = False
@@ -1381,8 +1373,6 @@ Err_Sub:
         Dim Syori_pos01 As Integer
         Dim Syori_pos02 As Integer
         Dim Syori_pos03 As Integer
-        Dim Syori_pos04 As Integer
-        Dim Syori_pos05 As Integer
 
         Dim Syoris1 As String
         Syoris1 = "https://www2.keiba.go.jp/KeibaWeb/TodayRaceInfo/Odds3LenFuku?k_raceDate="
@@ -1407,8 +1397,6 @@ Err_Sub:
         Syori_pos01 = 0
         Syori_pos02 = 0
         Syori_pos03 = 0
-        Syori_pos04 = 0
-        Syori_pos05 = 0
         '--------------------
         If InStr((Syori_pos02 + 1), strHtml, "ご指定のオッズの情報がありません") > 0 Then
             booHantei = False
@@ -1476,8 +1464,6 @@ Err_Sub:
         Dim Syori_pos01 As Integer
         Dim Syori_pos02 As Integer
         Dim Syori_pos03 As Integer
-        Dim Syori_pos04 As Integer
-        Dim Syori_pos05 As Integer
 
         Dim Syoris1 As String
         Syoris1 = "https://www2.keiba.go.jp/KeibaWeb/TodayRaceInfo/OddsUmLenTan?k_raceDate="
@@ -1501,8 +1487,6 @@ Err_Sub:
         Syori_pos01 = 0
         Syori_pos02 = 0
         Syori_pos03 = 0
-        Syori_pos04 = 0
-        Syori_pos05 = 0
         '--------------------
         If InStr((Syori_pos02 + 1), strHtml, "ご指定のオッズの情報がありません") > 0 Then
             booHantei = False
@@ -1566,8 +1550,6 @@ Err_Sub:
         Dim Syori_pos01 As Integer
         Dim Syori_pos02 As Integer
         Dim Syori_pos03 As Integer
-        Dim Syori_pos04 As Integer
-        Dim Syori_pos05 As Integer
 
         Dim Syoris1 As String
         Syoris1 = "https://www2.keiba.go.jp/KeibaWeb/TodayRaceInfo/OddsUmLenFuku?k_raceDate="
@@ -1591,8 +1573,6 @@ Err_Sub:
         Syori_pos01 = 0
         Syori_pos02 = 0
         Syori_pos03 = 0
-        Syori_pos04 = 0
-        Syori_pos05 = 0
         '--------------------
         If InStr((Syori_pos02 + 1), strHtml, "ご指定のオッズの情報がありません") > 0 Then
             booHantei = False
@@ -1652,10 +1632,8 @@ Err_Sub:
         If booKanri = False Then On Error GoTo Err_Sub
 
 
-        Dim Syori_pos01 As Integer
         Dim Syori_pos02 As Integer
         Dim Syori_pos03 As Integer
-        Dim Syori_pos04 As Integer
         Dim tarNo As Integer
 
         Dim Syoris1 As String
@@ -1677,10 +1655,8 @@ Err_Sub:
         strHtml = Replace(strHtml, " ", "")
         strHtml = Replace(strHtml, "　", "")
         '--------------------
-        Syori_pos01 = 0
         Syori_pos02 = 0
         Syori_pos03 = 0
-        Syori_pos04 = 0
         '-----------
         If InStr((Syori_pos02 + 1), strHtml, "ご指定のオッズの情報がありません") > 0 Then
             booHantei = False

@@ -4,17 +4,8 @@ Module Mod_13_FreeItem
         Dim dat日付 As Date = CDate(frm01Main.ComboBox1.Text)
         Dim int番 As Integer = CInt(Replace(frm03Kanri.ComboBox1.Text, "番", ""))
         Dim int人気 As Integer
-        Dim int単勝人気 As Integer
         Dim strText As String
         Dim int着 As Integer
-
-        'int単勝人気 取得
-        For i As Integer = 0 To 1000
-            If rituTansyo(0, i) > 0.0 Then
-                int単勝人気 = i
-                Exit For
-            End If
-        Next
 
         'int番_int単勝人気 取得
         For i As Integer = 0 To 1000
