@@ -14,13 +14,7 @@ Module Mod_13_FreeItem
         Next
 
         DeleteFolder("C:\VB\Shop\TwitterZenba")
-        ' Hidden so the button is left out of the saved picture.
-        frm01Main.ToolStripButton3.Visible = False
-        Try
-            F_outForm01MainToJpeg("C:\VB\Shop\TwitterZenba\oddsFrm01Main")
-        Finally
-            If booKanri = True Then frm01Main.ToolStripButton3.Visible = True
-        End Try
+        subSinmpleFrm01MainToJpeg()
 
         strText = ""
         Using sr As New IO.StreamReader("C:\VB\Shop\motoTxt\Odds\Twitter時系列グラフ.txt", System.Text.Encoding.UTF8)
@@ -62,6 +56,7 @@ Module Mod_13_FreeItem
     End Sub
 
     Sub subSinmpleFrm01MainToJpeg()
+        ' Hidden so the button is left out of the saved picture.
         frm01Main.ToolStripButton3.Visible = False
         Try
             F_outForm01MainToJpeg("C:\VB\Shop\TwitterZenba\oddsFrm01Main")
